@@ -1,0 +1,71 @@
+Partial Class frmChronosense
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtPercentage4 As System.Windows.Forms.Label
+    Friend WithEvents lblPercentage_4 As System.Windows.Forms.Label
+    Friend WithEvents txtStopTijd4 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents txtStartTijd4 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents lblStop_4 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents lblStart_4 As System.Windows.Forms.Label
+    Friend WithEvents trbTijd4 As System.Windows.Forms.TrackBar
+    Friend WithEvents trbNiveau4 As System.Windows.Forms.TrackBar
+    Friend WithEvents grpLichtNiveau3 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtPercentage3 As System.Windows.Forms.Label
+    Friend WithEvents lblPercentage_3 As System.Windows.Forms.Label
+    Friend WithEvents txtStopTijd3 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtStartTijd3 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents lblStop_3 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents lblStart_3 As System.Windows.Forms.Label
+    Friend WithEvents trbTijd3 As System.Windows.Forms.TrackBar
+    Friend WithEvents trbNiveau3 As System.Windows.Forms.TrackBar
+    Friend WithEvents grpLichtNiveau2 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtStopTijd2 As System.Windows.Forms.Label
+    Friend WithEvents txtPercentage2 As System.Windows.Forms.Label
+    Friend WithEvents txtStartTijd2 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lblStop_2 As System.Windows.Forms.Label
+    Friend WithEvents lblPercentage_2 As System.Windows.Forms.Label
+    Friend WithEvents lblStart_2 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents trbTijd2 As System.Windows.Forms.TrackBar
+    Friend WithEvents trbNiveau2 As System.Windows.Forms.TrackBar
+    Friend WithEvents grpLichtNiveau1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtStopTijd1 As System.Windows.Forms.Label
+    Friend WithEvents txtStartTijd1 As System.Windows.Forms.Label
+    Friend WithEvents txtPercentage1 As System.Windows.Forms.Label
+    Friend WithEvents lblLN1Text7 As System.Windows.Forms.Label
+    Friend WithEvents lblLN1Text8 As System.Windows.Forms.Label
+    Friend WithEvents lblStop_1 As System.Windows.Forms.Label
+    Friend WithEvents lblLN1Text6 As System.Windows.Forms.Label
+    Friend WithEvents lblPercentage_1 As System.Windows.Forms.Label
+    Friend WithEvents trbTijd1 As System.Windows.Forms.TrackBar
+    Friend WithEvents lblStart_1 As System.Windows.Forms.Label
+    Friend WithEvents trbNiveau1 As System.Windows.Forms.TrackBar
+    Friend WithEvents grpLampSelectie As System.Windows.Forms.GroupBox
+    Friend WithEvents lblLocatie As System.Windows.Forms.Label
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents cmbMidnightOffset As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdBrowse As System.Windows.Forms.Button
+    Friend WithEvents lblDimregime As System.Windows.Forms.Label
+    Friend WithEvents txtDimregime As System.Windows.Forms.TextBox
+    Friend WithEvents lblLamp As System.Windows.Forms.Label
+    Friend WithEvents cmbLampType As System.Windows.Forms.ComboBox
+    Friend WithEvents SerialPort As System.IO.Ports.SerialPort
+
+    Friend WithEvents ofdSelectFile As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents timUsbProgramming As System.Windows.Forms.Timer
+    Friend WithEvents USBDetection As System.Windows.Forms.Timer
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton3 As System.Windows.Forms.RadioButton
+    Friend WithEvents cmbCountryList As System.Windows.Forms.ComboBox
+End Class
