@@ -469,12 +469,12 @@ Partial Public Class frmDynaDimmer
         End If
 
         ' Each trackbar step is 15 minutes. Example: value 36 gives 2048 + 540 - 540 -
-        ' vMidNightCalc = 2048 - vMidNightCalc. ConvertToHex3 keeps only three hex digits, so the
+        ' O = 2048 - O. ConvertToHex3 keeps only three hex digits, so the
         ' result must stay between 0 and 4095.
-        vTijd1 = 2048 + (trbTijd1.Value * 15) - 540 - vMidNightCalc
-        vTijd2 = 2048 + (trbTijd2.Value * 15) - 540 - vMidNightCalc
-        vTijd3 = 2048 + (trbTijd3.Value * 15) - 540 - vMidNightCalc
-        vTijd4 = 2048 + (trbTijd4.Value * 15) - 540 - vMidNightCalc
+        vTijd1 = 2048 + (trbTijd1.Value * 15) - 540 - O
+        vTijd2 = 2048 + (trbTijd2.Value * 15) - 540 - O
+        vTijd3 = 2048 + (trbTijd3.Value * 15) - 540 - O
+        vTijd4 = 2048 + (trbTijd4.Value * 15) - 540 - O
 
 
         ' Layout is ";PUT,slot,name,L1,T1,L2,T2,L3,T3,L4,T4,L5," followed by the lamp byte, the

@@ -1,0 +1,22 @@
+Imports System.Linq
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class WelcomeTests
+    ''' <summary>Job: the start window reads the three language files and offers the choices.</summary>
+    <Fact>
+    Public Sub WelcomeListsApplicationsRegionsAndLanguages()
+        ProgramFolder.StartAs()
+        Global.GarmeTro.My.MySettings.Default.SelectedApplication = 1
+        Global.GarmeTro.My.MySettings.Default.SelectedRegion = 1
+        Using form As New Welcome()
+            form.Show()
+            Assert.Equal({"Chronosense", "Dynadimmer"}, form.cmbApplication.Items.Cast(Of String)())
+            Assert.Equal("Dynadimmer", form.cmbApplication.Text)
+            Assert.Equal({"Asia Pacific", "Europe", "North America"}, form.cmbProgrammerRegion.Items.Cast(Of String)())
+            Assert.Equal("Europe", form.cmbProgrammerRegion.Text)
+            Dim languages = form.cmbApplicationLanguage.Items.Cast(Of String)().Where(Function(s) s <> "").ToArray()
+            Assert.Equal({"English", "Nederlands"}, languages)
+        End Using
+    End Sub
+End Class
