@@ -340,11 +340,11 @@ Public Class Welcome
         ' Chronosense lists only North America at index 0, so the Asia list is used only for
         ' Dynadimmer.
         If cmbProgrammerRegion.SelectedIndex = 0 And cmbApplication.SelectedIndex = 1 Then
-            cmbApplicationLanguage.DataSource = Language_Asia
+            cmbApplicationLanguage.DataSource = Array.FindAll(Language_Asia, Function(l) l IsNot Nothing)
         ElseIf cmbProgrammerRegion.SelectedIndex = 1 Then
-            cmbApplicationLanguage.DataSource = Language_Euro
+            cmbApplicationLanguage.DataSource = Array.FindAll(Language_Euro, Function(l) l IsNot Nothing)
         Else
-            cmbApplicationLanguage.DataSource = Language_NA
+            cmbApplicationLanguage.DataSource = Array.FindAll(Language_NA, Function(l) l IsNot Nothing)
         End If
 
         ' The language is reapplied because replacing DataSource changes the shown item.

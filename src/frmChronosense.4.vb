@@ -151,8 +151,8 @@ Partial Public Class frmChronosense
         pnlLicht5.Left = pnlOmtrek.Left - 30 + pnlDim1.Width + pnlDim2.Width + pnlDim3.Width + pnlDim4.Width
         pnlLicht5.Height = pnlOmtrek.Height - pnlDim5.Height
         ' Keeps the picture box in the chart's bottom-right corner, 5 px inside the edge.
-        pbxDynamicom.Left = pnlOmtrek.Left + pnlOmtrek.Width - pbxDynamicom.Width - 5
-        pbxDynamicom.Top = pnlOmtrek.Top + pnlOmtrek.Height - pbxDynamicom.Height - 5
+        pbxDranovex.Left = pnlOmtrek.Left + pnlOmtrek.Width - pbxDranovex.Width - 5
+        pbxDranovex.Top = pnlOmtrek.Top + pnlOmtrek.Height - pbxDranovex.Height - 5
         Calculate_Besparing()
         AdjustForm()
     End Sub

@@ -10,14 +10,14 @@ Partial Public Class frmDynaDimmer
     Dim msReceive As String
 
     ''' <summary>
-    ''' These arrays stay Nothing until something allocates them. Reading an element or calling
-    ''' GetUpperBound before that throws a NullReferenceException.
+    ''' The tables New fills from the data, language and offset files, with the bounds that
+    ''' frmChronosense uses.
     ''' </summary>
-    Dim Data(,) As String
-    Dim Data1(,) As String
-    Dim Data2(,) As String
-    Dim Language(,) As String
-    Dim MidNightOffset(,) As String
+    Dim Data(201, 45) As String
+    Dim Data1(201, 45) As String
+    Dim Data2(201, 45) As String
+    Dim Language(100, 100) As String
+    Dim MidNightOffset(256, 5) As String
 
     ''' <summary>
     ''' These strings start as Nothing, not as an empty string. VB's = operator treats Nothing as

@@ -1,0 +1,70 @@
+Imports System.ComponentModel
+Imports System.Linq
+
+Public Class ChronosenseTests
+    Private Shared Function Chronosense() As frmChronosense
+        Return CType(OpenFromWelcome(0, 0), frmChronosense)
+    End Function
+
+    ''' <summary>Sets the schedule as a user does: name, lamp, mode and the two times.</summary>
+    Private Shared Sub SetSchedule(ByVal form As frmChronosense, ByVal name As String, ByVal time1 As Integer, ByVal time2 As Integer)
+        form.txtDimregime.Text = name
+        form.cmbLampType.Text = "LED-INTA-0700C-210-DNM"
+        form.RadioButton2.Checked = True
+        form.trbTijd1.Value = time1
+        Raise(form, "trbTijd1_Scroll")
+        form.trbTijd2.Value = time2
+        Raise(form, "trbTijd2_Scroll")
+    End Sub
+
+    Private Shared Function ShapeFile(ByVal name As String) As String
+        Return IO.Path.Combine(ProgramFolder.Path, "C:\DynadimmerDimmingShapes\" & name & ".dta")
+    End Function
+
+    <Fact>
+    Public Sub WelcomeOpensChronosenseWithItsTables()
+        Dim form = Chronosense()
+        Assert.Equal({"LED-INTA-0350C-105-DNM", "LED-INTA-0700C-210-DNM", "HPS-100W-ELECTRONIC"}, form.cmbLampType.Items.Cast(Of String)())
+        Assert.Equal({"Canada", "United States", "Mexico"}, form.cmbCountryList.Items.Cast(Of String)())
+        Assert.Equal({"Halifax NS", "Montreal QC", "Toronto ON", "Vancouver BC"}, form.cmbMidnightOffset.Items.Cast(Of String)())
+        Assert.Equal("Lamp selection", form.grpLampSelectie.Text)
+        Assert.Equal("SENSOR + TIMER", form.RadioButton2.Text)
+        CloseAll()
+    End Sub
+
+    ''' <summary>
+    ''' Dimming to 50 % from step 31 to 46 (10:45 PM to 2:30 AM), where the solar curve is 1, takes
+    ''' 15 quarter hours from 80 W to 46 W. Over the night the lamp uses 80 W × (16 + 2 × the sum of
+    ''' the 24 ramp points) = 13505 quarter-hour watts, 3376.25 a year in the form's units.
+    ''' </summary>
+    <Fact>
+    Public Sub EditingTheScheduleRedrawsTheChartAndTheSaving()
+        Dim form = Chronosense()
+        SetSchedule(form, "Saving", 31, 46)
+        Assert.Equal("10:45 PM", form.txtStopTijd1.Text)
+        Assert.Equal("2:30 AM", form.txtStopTijd2.Text)
+        Assert.Equal(CInt(form.pnlOmtrek.Width * 15 / 76), form.pnlDim2.Width)
+        Assert.Equal(form.pnlOmtrek.Height \ 2, form.pnlLicht2.Height)
+        Assert.Equal({"33", "29", "4", "13.7"}, {form.lblMax.Text, form.lblDim.Text, form.lblBesparing.Text, form.lblProcentueel.Text})
+        form.txtCost.Text = "0.5"
+        Assert.Equal("2", form.lblTotalSavingCost.Text)
+        CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub SavedScheduleOpensFromTheCommandLine()
+        Dim file = ShapeFile("Main St- 2-3    ")
+        IO.File.Delete(file)
+        Dim form = Chronosense()
+        SetSchedule(form, "Main St. 2/3", 31, 46)
+        form.cmdSave.PerformClick()
+        ' Halifax NS is offset row 1, 34 minutes: 2048 + 31 × 15 − 540 − 34 = 0x793.
+        Assert.Equal("Main St. 2/3    ,TS,793,874,0201FFFF", IO.File.ReadAllLines(file)(0))
+
+        form = CType(OpenFromWelcome(0, 0, args:={file}), frmChronosense)
+        Assert.Equal({"Main St. 2/3    ", "LED-INTA-0700C-210-DNM", "Halifax NS"}, {form.txtDimregime.Text, form.cmbLampType.Text, form.cmbMidnightOffset.Text})
+        Assert.Equal({31, 46}, {form.trbTijd1.Value, form.trbTijd2.Value})
+        Assert.True(form.RadioButton2.Checked)
+        CloseAll()
+    End Sub
+End Class
