@@ -67,4 +67,76 @@ Public Class ChronosenseTests
         Assert.True(form.RadioButton2.Checked)
         CloseAll()
     End Sub
+
+    <Fact>
+    Public Sub SetUpButtonReturnsToWelcome()
+        Dim form = Chronosense()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            form.SetUpButton.PerformClick()
+            Assert.Equal({"Return to the start window?"}, boxes.Texts)
+        End Using
+        Assert.True(form.IsDisposed)
+        Assert.IsType(Of Welcome)(Application.OpenForms.Cast(Of Form)().Single())
+        CloseAll()
+    End Sub
+
+    ''' <summary>An unknown lamp code leaves the lamp empty; an unknown offset code takes row 5.</summary>
+    <Fact>
+    Public Sub BrowsedFileWithUnknownCodesFallsBack()
+        Dim file = ShapeFile("Unknown codes   ")
+        IO.File.WriteAllText(file, "Unknown codes   ,SO,793,874,0963FFFF" & vbCr & vbCrLf)
+        Dim form = Chronosense()
+        form.ofdSelectFile.FileName = file
+        Raise(form, "ofdSelectFile_FileOk", New CancelEventArgs())
+        Assert.Equal({"Unknown codes   ", "", "United States", "Boston MA"}, {form.txtDimregime.Text, form.cmbLampType.Text, form.cmbCountryList.Text, form.cmbMidnightOffset.Text})
+        Assert.True(form.RadioButton1.Checked)
+        CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub DamagedOrForeignFilesAreRefused()
+        Dim damaged = ShapeFile("Damaged")
+        IO.File.WriteAllText(damaged, "Damaged,TS,793,874" & vbCrLf)
+        Dim form = Chronosense()
+        Using boxes As New MessageBoxes()
+            form.ofdSelectFile.FileName = damaged
+            Raise(form, "ofdSelectFile_FileOk", New CancelEventArgs())
+            form.ofdSelectFile.FileName = IO.Path.Combine(ProgramFolder.Path, "ChronosenseDataFile_NA.txt")
+            Raise(form, "ofdSelectFile_FileOk", New CancelEventArgs())
+            Assert.Equal({"File is probably damaged.", "File needs a .dta extension."}, boxes.Texts)
+        End Using
+        Assert.Equal("", form.txtDimregime.Text)
+        CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub SavingAsksBeforeOverwritingAndKeepsReadOnlyFiles()
+        Dim file = ShapeFile("Guarded         ")
+        If IO.File.Exists(file) Then IO.File.SetAttributes(file, IO.FileAttributes.Normal)
+        IO.File.Delete(file)
+        Dim form = Chronosense()
+        SetSchedule(form, "Guarded", 31, 46)
+        form.cmdSave.PerformClick()
+        form.trbTijd2.Value = 50
+        Raise(form, "trbTijd2_Scroll")
+        Using boxes As New MessageBoxes(DialogResult.No)
+            form.cmdSave.PerformClick()
+            Assert.Equal({"Dimming schedule exists. Overwrite?"}, boxes.Texts)
+        End Using
+        Assert.Contains(",874,", IO.File.ReadAllText(file))
+        form.cbReadOnly.Checked = True
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            form.cmdSave.PerformClick()
+        End Using
+        Assert.Contains(",8B0,", IO.File.ReadAllText(file))
+        Assert.True(New IO.FileInfo(file).IsReadOnly)
+        form.trbTijd2.Value = 46
+        Raise(form, "trbTijd2_Scroll")
+        Using boxes As New MessageBoxes()
+            form.cmdSave.PerformClick()
+            Assert.Equal({"Dimming schedule exists and read only. Please specify a new dimming shape name!"}, boxes.Texts)
+        End Using
+        Assert.Contains(",8B0,", IO.File.ReadAllText(file))
+        CloseAll()
+    End Sub
 End Class

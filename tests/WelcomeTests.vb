@@ -9,6 +9,7 @@ Public Class WelcomeTests
         ProgramFolder.StartAs()
         Global.GarmeTro.My.MySettings.Default.SelectedApplication = 1
         Global.GarmeTro.My.MySettings.Default.SelectedRegion = 1
+        Global.GarmeTro.My.MySettings.Default.SelectedApplicationLanguage = "Nederlands"
         Using form As New Welcome()
             form.Show()
             Assert.Equal({"Chronosense", "Dynadimmer"}, form.cmbApplication.Items.Cast(Of String)())
@@ -17,6 +18,7 @@ Public Class WelcomeTests
             Assert.Equal("Europe", form.cmbProgrammerRegion.Text)
             Dim languages = form.cmbApplicationLanguage.Items.Cast(Of String)().Where(Function(s) s <> "").ToArray()
             Assert.Equal({"English", "Nederlands"}, languages)
+            Assert.Equal("Nederlands", form.cmbApplicationLanguage.Text)
         End Using
     End Sub
 End Class
