@@ -26,6 +26,8 @@ Public Class frmPassword
       frmChronosense.cbMultiProg.Enabled = False
       frmChronosense.btnUsbProgram.Enabled = False
       frmChronosense.btnUsbRead.Enabled = False
+      ' The last poll's reply would otherwise come before the first command's in rtbCmdMonitor.
+      If frmChronosense.SerialPort.IsOpen Then frmChronosense.SerialPort.DiscardInBuffer()
       frmChronosense.Enabled = True
       Me.Close()
     Else
