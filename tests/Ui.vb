@@ -45,6 +45,15 @@ Friend Module Ui
         Loop While DateTime.Now < until
     End Sub
 
+    ''' <summary>Lets the program run until the condition holds, for five seconds at most.</summary>
+    Public Function PumpUntil(ByVal condition As Func(Of Boolean), Optional ByVal milliseconds As Integer = 5000) As Boolean
+        Dim until = DateTime.Now.AddMilliseconds(milliseconds)
+        Do Until condition() Or DateTime.Now > until
+            Pump(20)
+        Loop
+        Return condition()
+    End Function
+
     Public Sub CloseAll()
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Close()

@@ -81,7 +81,7 @@ Module DimmerDevice
             If line.StartsWith("$PROG") Then Return "Dynadimmer flex programmer V0.1"
             If line.StartsWith("TXT_") Then Return "OK"
             If line.StartsWith(";PUT,") And line.Length > 7 Then Store(line.Substring(5, 1), line.Substring(7))
-            If line.StartsWith(";GET,") And line.Length = 6 Then Return line.Substring(5, 1) & "," & Records(line.Substring(5, 1))
+            If line.StartsWith(";GET,") And Records.ContainsKey(Mid(line, 6)) Then Return Mid(line, 6) & "," & Records(Mid(line, 6))
             Return Nothing
         End If
         ' With no unit on the cable only the cable answers, in four characters and the CR.
