@@ -147,6 +147,7 @@ Partial Public Class frmChronosense
         Me.cmbLampType = New System.Windows.Forms.ComboBox()
         Me.SerialPort = New System.IO.Ports.SerialPort(Me.components)
         Me.ofdSelectFile = New System.Windows.Forms.OpenFileDialog()
+        Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument()
         Me.timUsbProgramming = New System.Windows.Forms.Timer(Me.components)
         Me.USBDetection = New System.Windows.Forms.Timer(Me.components)
         Me.grpInstellingen.SuspendLayout()

@@ -441,6 +441,36 @@ Partial Public Class frmChronosense
 
     End Sub
 
+    Private Sub PrintButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
+        ' The report goes to the default printer.
+        PrintDocument1.Print()
+    End Sub
+
+    ''' <summary>
+    ''' One page: the schedule as the window shows it, with its mode, each period from its start to
+    ''' its stop time at its level, and the saving with its cost.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim Mode As String = ""
+        For Each Choice As RadioButton In {RadioButton1, RadioButton2, RadioButton3}
+            If Choice.Checked Then Mode = Choice.Text
+        Next
+        Dim Starts() As String = {txtStartTijd1.Text, txtStartTijd2.Text, txtStopTijd2.Text}
+        Dim Stops() As String = {txtStopTijd1.Text, txtStopTijd2.Text, lblLN1Text8.Text}
+        Dim Levels() As String = {txtPercentage1.Text, txtPercentage2.Text, txtPercentage3.Text}
+        Dim Report As New List(Of String) From {Me.Text, "", lblDimregime.Text & ": " & txtDimregime.Text, lblLamp.Text & ": " & cmbLampType.Text, lblLocatie.Text & ": " & cmbCountryList.Text & ", " & cmbMidnightOffset.Text, GroupBox1.Text & ": " & Mode, ""}
+        For Period As Integer = 0 To 2
+            Report.Add(CStr(Period + 1) & ": " & Starts(Period) & " - " & Stops(Period) & "   " & Levels(Period) & " %")
+        Next
+        Report.AddRange({"", grpBesparing.Text, lblText.Text & ": " & lblMax.Text & " kWh", Label1.Text & ": " & lblDim.Text & " kWh", Label7.Text & ": " & lblBesparing.Text & " kWh", Label4.Text & ": " & lblProcentueel.Text & " %", Label6.Text & ": " & txtCost.Text & " " & lblCurrency.Text & "/kWh", Label12.Text & ": " & lblCurrency.Text & " " & lblTotalSavingCost.Text})
+        Dim LineTop As Single = e.MarginBounds.Top
+        For Each Line As String In Report
+            e.Graphics.DrawString(Line, Font, Brushes.Black, e.MarginBounds.Left, LineTop)
+            LineTop += Font.GetHeight(e.Graphics) * 1.5F
+        Next
+        e.HasMorePages = False
+    End Sub
+
 #End Region
 
 

@@ -77,5 +77,6 @@ Partial Public Class frmChronosense
     Friend WithEvents btSendCommand As System.Windows.Forms.Button
     Friend WithEvents cbSpecialCmd As System.Windows.Forms.CheckBox
     Friend WithEvents cbReadOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
 
 End Class

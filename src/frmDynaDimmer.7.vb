@@ -710,4 +710,31 @@ Partial Class frmDynaDimmer
         UnitReadyToProgrammed = 2
     End Enum
 
+    Private Sub PrintButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
+        ' The report goes to the default printer.
+        PrintDocument1.Print()
+    End Sub
+
+    ''' <summary>
+    ''' One page: the schedule as the window shows it, each period from its start to its stop time at
+    ''' its level, and the saving with its cost.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim Periods() As String = {grpLichtNiveau1.Text, grpLichtNiveau2.Text, grpLichtNiveau3.Text, grpLichtNiveau4.Text, grpLichtNiveau5.Text}
+        Dim Starts() As String = {txtStartTijd1.Text, txtStartTijd2.Text, txtStartTijd3.Text, txtStartTijd4.Text, txtStartTijd5.Text}
+        Dim Stops() As String = {txtStopTijd1.Text, txtStopTijd2.Text, txtStopTijd3.Text, txtStopTijd4.Text, lblLN1Text8.Text}
+        Dim Levels() As String = {txtPercentage1.Text, txtPercentage2.Text, txtPercentage3.Text, txtPercentage4.Text, txtPercentage5.Text}
+        Dim Report As New List(Of String) From {Me.Text, "", lblDimregime.Text & ": " & txtDimregime.Text, lblLamp.Text & ": " & cmbLampType.Text, lblLocatie.Text & ": " & cmbMidnightOffset.Text, ""}
+        For Period As Integer = 0 To 4
+            Report.Add(Periods(Period) & ": " & Starts(Period) & " - " & Stops(Period) & "   " & Levels(Period) & " %")
+        Next
+        Report.AddRange({"", grpBesparing.Text, lblText.Text & ": " & lblMax.Text & " kWh", Label1.Text & ": " & lblDim.Text & " kWh", Label7.Text & ": " & lblBesparing.Text & " kWh", Label4.Text & ": " & lblProcentueel.Text & " %", Label6.Text & ": " & txtCost.Text & " " & lblCurrency.Text & "/kWh", Label12.Text & ": " & lblCurrency.Text & " " & lblTotalSavingCost.Text})
+        Dim LineTop As Single = e.MarginBounds.Top
+        For Each Line As String In Report
+            e.Graphics.DrawString(Line, Font, Brushes.Black, e.MarginBounds.Left, LineTop)
+            LineTop += Font.GetHeight(e.Graphics) * 1.5F
+        Next
+        e.HasMorePages = False
+    End Sub
+
 End Class

@@ -2,13 +2,15 @@
 # Starts GarmeTro beside a stand-in for its hardware: socat makes a serial pair whose program end is
 # /dev/ttyUSB0 (choose that port in the window), stubs/DimmerDevice answers at the other end in the
 # foreground, and the pty shim is preloaded into both; stubs/fonts.conf gives the forms the font
-# metrics they were laid out for. Ends what it started when the stand-in ends.
+# metrics they were laid out for; stubs/printer.sh gives it a PDF printer. Ends what it started
+# when the stand-in ends.
 #   stubs/run.sh chronosense|dynadimmer|programmer
 set -euo pipefail
 mode=${1:?usage: stubs/run.sh chronosense|dynadimmer|programmer}
 here=$(cd "$(dirname "$0")" && pwd)
 root=$(dirname "$here")
 [ -f "$here/libptyshim.so" ] || gcc -shared -fPIC -o "$here/libptyshim.so" "$here/ptyshim.c" -ldl
+"$here/printer.sh"
 dotnet build -nologo -v q "$root/src/GarmeTro.vbproj" > /dev/null
 dotnet build -nologo -v q "$here/DimmerDevice/DimmerDevice.vbproj" > /dev/null
 socat pty,raw,echo=0,link=/dev/ttyUSB0 pty,raw,echo=0,link=/tmp/dimmer-device &
