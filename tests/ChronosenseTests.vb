@@ -71,13 +71,7 @@ Public Class ChronosenseTests
     <Fact>
     Public Sub SetUpButtonReturnsToWelcome()
         Dim form = Chronosense()
-        Using boxes As New MessageBoxes(DialogResult.Yes)
-            form.SetUpButton.PerformClick()
-            Assert.Equal({"Return to the start window?"}, boxes.Texts)
-        End Using
-        Assert.True(form.IsDisposed)
-        Assert.IsType(Of Welcome)(Application.OpenForms.Cast(Of Form)().Single())
-        CloseAll()
+        AssertBackToWelcome(form, form.SetUpButton)
     End Sub
 
     ''' <summary>An unknown lamp code leaves the lamp empty; an unknown offset code takes row 5.</summary>

@@ -103,13 +103,7 @@ Public Class DynadimmerTests
     <Fact>
     Public Sub SetUpButtonReturnsToWelcome()
         Dim form = Dynadimmer(2)
-        Using boxes As New MessageBoxes(DialogResult.Yes)
-            form.SetUpButton.PerformClick()
-            Assert.Equal({"Return to the start window?"}, boxes.Texts)
-        End Using
-        Assert.True(form.IsDisposed)
-        Assert.IsType(Of Welcome)(Application.OpenForms.Cast(Of Form)().Single())
-        CloseAll()
+        AssertBackToWelcome(form, form.SetUpButton)
     End Sub
 
     ''' <summary>An unknown offset code takes offset row 22; an unknown lamp code is reported.</summary>

@@ -54,6 +54,17 @@ Friend Module Ui
         Return condition()
     End Function
 
+    ''' <summary>The way back: the window asks, closes on Yes, and Welcome is the one window left.</summary>
+    Public Sub AssertBackToWelcome(ByVal form As Form, ByVal back As Button)
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            back.PerformClick()
+            Assert.Equal({"Return to the start window?"}, boxes.Texts)
+        End Using
+        Assert.True(form.IsDisposed)
+        Assert.IsType(Of Welcome)(Application.OpenForms.Cast(Of Form)().Single())
+        CloseAll()
+    End Sub
+
     Public Sub CloseAll()
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Close()
