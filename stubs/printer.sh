@@ -4,7 +4,7 @@
 # in ~/PDF/. Used by stubs/run.sh and .ci/run.
 pgrep -x cupsd > /dev/null || cupsd
 for _ in $(seq 50); do lpstat -r > /dev/null 2>&1 && break; sleep 0.1; done
-if ! lpstat -d 2> /dev/null | grep -q "system default destination"; then
+if ! lpstat -d 2> /dev/null | grep -q "^system default destination"; then
     lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2> /dev/null
     lpadmin -d PDF
 fi
