@@ -373,9 +373,6 @@ Partial Public Class frmDynaDimmer
             ' items.
             cmbCurrency.SelectedIndex = 2
         End If
-        If My.Settings.SelectedRegion = 2 Then
-            cmbLampType.Text = "LED-INTA-0700C-210-DNM"
-        End If
 
         ' This lookup matches the saved language against column 2 (display name). The earlier
         ' lookups match against column 1.
@@ -463,6 +460,9 @@ Partial Public Class frmDynaDimmer
         C(74) = 0
         C(75) = 0
         C(76) = 0
+        If My.Settings.SelectedRegion = 2 Then
+            cmbLampType.Text = "LED-INTA-0700C-210-DNM"
+        End If
 
         Try
             ' Any exception while listing ports shows language text 42 and ends the application.

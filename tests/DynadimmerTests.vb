@@ -25,15 +25,16 @@ Public Class DynadimmerTests
     End Sub
 
     <Theory>
-    <InlineData(0, "Asia Pacific", 22, "", "None")>
-    <InlineData(1, "Europe", 23, "", "None")>
-    <InlineData(2, "North America", 22, "LED-INTA-0700C-210-DNM", "Boston MA")>
-    Public Sub WelcomeOpensDynadimmerWithTheRegionsTables(ByVal region As Integer, ByVal title As String, ByVal offsets As Integer, ByVal lamp As String, ByVal offset As String)
+    <InlineData(0, "Asia Pacific", 22, "", "None", "...... ...... ...... ......")>
+    <InlineData(1, "Europe", 23, "", "None", "...... ...... ...... ......")>
+    <InlineData(2, "North America", 22, "LED-INTA-0700C-210-DNM", "Boston MA", "33 33 0 0.0")>
+    Public Sub WelcomeOpensDynadimmerWithTheRegionsTables(ByVal region As Integer, ByVal title As String, ByVal offsets As Integer, ByVal lamp As String, ByVal offset As String, ByVal figures As String)
         Dim form = Dynadimmer(region)
         Assert.Equal("Dynadimmer programmer V3.3.6 - " & title, form.Text)
         Assert.Equal({"LED-INTA-0350C-105-DNM", "LED-INTA-0700C-210-DNM", "HPS-100W-ELECTRONIC"}, form.cmbLampType.Items.Cast(Of String)())
         Assert.Equal(offsets, form.cmbMidnightOffset.Items.Count)
         Assert.Equal({lamp, offset, "Settings"}, {form.cmbLampType.Text, form.cmbMidnightOffset.Text, form.grpInstellingen.Text})
+        Assert.Equal(figures, String.Join(" ", form.lblMax.Text, form.lblDim.Text, form.lblBesparing.Text, form.lblProcentueel.Text))
         CloseAll()
     End Sub
 
