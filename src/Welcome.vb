@@ -206,9 +206,10 @@ Public Class Welcome
             Return
         End If
 
-        ' The indexes follow Region_Dynadimmer order: Asia Pacific, Europe, North America. End
-        ' stops the whole application, not just this dialog.
-        Select Case cmbProgrammerRegion.SelectedIndex
+        ' The region is looked up in Region_Dynadimmer order: Asia Pacific, Europe, North America,
+        ' so Chronosense's only region checks the North America files. End stops the whole
+        ' application, not just this dialog.
+        Select Case Array.IndexOf(Region_Dynadimmer, cmbProgrammerRegion.Text)
             Case 0
                 If Not File.Exists("DynadimmerDataFile_AP.txt") Then
                     MsgBox("AP data file not exists!")
@@ -362,7 +363,7 @@ Public Class Welcome
                 My.MySettings.Default.SelectedRegion = 0
             End If
 
-            My.MySettings.Default.SelectedApplicationOffset = "English"
+            My.MySettings.Default.SelectedProgrammerLanguage = "English"
             templanguage = "English"
             My.MySettings.Default.Save()
             ' This keeps the region handler, fired by the DataSource change below, from resetting

@@ -19,6 +19,11 @@ Public Class WelcomeTests
             Dim languages = form.cmbApplicationLanguage.Items.Cast(Of String)().Where(Function(s) s <> "").ToArray()
             Assert.Equal({"English", "Nederlands"}, languages)
             Assert.Equal("Nederlands", form.cmbApplicationLanguage.Text)
+            ' Another product resets the programmer language and leaves the offset alone.
+            Global.GarmeTro.My.MySettings.Default.SelectedProgrammerLanguage = "Nederlands"
+            Global.GarmeTro.My.MySettings.Default.SelectedApplicationOffset = "Amsterdam"
+            form.cmbApplication.SelectedIndex = 0
+            Assert.Equal({"English", "Amsterdam"}, {Global.GarmeTro.My.MySettings.Default.SelectedProgrammerLanguage, Global.GarmeTro.My.MySettings.Default.SelectedApplicationOffset})
         End Using
     End Sub
 End Class
