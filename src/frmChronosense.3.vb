@@ -163,6 +163,7 @@ Partial Public Class frmChronosense
                     MsgBox(Language(SelectedApplicationLanguage, 41)) ' Bestand is waarschijnlijk beschadigd.
                 End If
             Else
+                infile.Close()
                 MsgBox(Language(SelectedApplicationLanguage, 50)) ' File needs a .dta extension.
             End If
         End If
@@ -361,15 +362,16 @@ Partial Public Class frmChronosense
             Index = 1
         End If
 
+        ' The saved offset is the text shown, so it is looked up in column 2.
         For Index = 1 To UBound(MidNightOffset)
-            If MidNightOffset(Index, 1) = My.Settings.SelectedApplicationOffset Then
+            If MidNightOffset(Index, 2) = My.Settings.SelectedApplicationOffset Then
                 Exit For
             End If
         Next
         If Index > 254 Then
             Index = 1
         End If
-        cmbMidnightOffset.SelectedItem = Index
+        cmbMidnightOffset.SelectedItem = MidNightOffset(Index, 2)
         ' With no saved offset, region 3 starts on offset row 5 and every other region on row 1.
         If My.Settings.SelectedApplicationOffset = "" Then
             If My.Settings.SelectedRegion = 3 Then
@@ -460,7 +462,9 @@ Partial Public Class frmChronosense
                 cmbCountryList.Items.Add(LocationCount(Index, 1))
             End If
         Next
-        cmbCountryList.SelectedIndex = 0
+        ' The list still holds every offset, so its position is the offset's row: its country and
+        ' the offset are selected.
+        MidnightOffsetIndexCount(cmbMidnightOffset.SelectedIndex + 1)
 
         Try
             ' With no ports, UBound is -1 and the list stays empty. Any exception here ends the

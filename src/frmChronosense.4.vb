@@ -266,7 +266,7 @@ Partial Public Class frmChronosense
             pChar2 = Mid(pHexString, 3, 1)
             pChar1 = Mid(pHexString, 2, 1)
             pChar0 = Mid(pHexString, 1, 1)
-            pInt0 = -(pInt1 = pInt2 = pInt3 = 0)
+            pInt0 = 0 : pInt1 = 0 : pInt2 = 0 : pInt3 = 0
             If "0" <= pChar0 And pChar0 <= "9" Then pInt0 = CInt(pChar0)
             If "A" <= pChar0 And pChar0 <= "F" Then pInt0 = 10 + Asc(pChar0) - 65
             If "a" <= pChar0 And pChar0 <= "f" Then pInt0 = 10 + Asc(pChar0) - 97
@@ -431,7 +431,7 @@ Partial Public Class frmChronosense
         End If
     End Function
 
-    Private Sub DeleteChar(ByVal vString As String, ByVal vChar As String)
+    Private Sub DeleteChar(ByRef vString As String, ByVal vChar As String)
         Dim lWaarde As Boolean
         Dim lposSpace As Long
         Dim lStringlength As Long
@@ -454,7 +454,7 @@ Partial Public Class frmChronosense
             If (lposSpace > 1) And (lposSpace < lStringlength) Then
                 If vChar <> Chr(27) Then
                     vString = Strings.Left(vString, lposSpace - 1) + Strings.Right(vString, lStringlength - lposSpace)
-                ElseIf (lStringlength - lposSpace) > 1 Then
+                Else
                     vString = Strings.Left(vString, lposSpace - 1) + Strings.Right(vString, lStringlength - lposSpace - 1)
                 End If
             End If

@@ -156,6 +156,7 @@ Partial Public Class frmChronosense
             End If
 
         Else
+            sRead.Close()
             MsgBox(Language(SelectedApplicationLanguage, 50))
         End If
 
@@ -175,7 +176,7 @@ Partial Public Class frmChronosense
                     Exit For
                 End If
             Next
-            If i >= 100 Then
+            If i > 100 Then
                 MsgBox(Language(SelectedApplicationLanguage, 36))
                 Exit Function
             Else
@@ -304,7 +305,7 @@ Partial Public Class frmChronosense
                     Exit For
                 End If
             Next
-            If a >= 100 Then
+            If a > 100 Then
                 pnlMinimum.Visible = False
                 Exit Sub
             End If
@@ -412,10 +413,10 @@ Partial Public Class frmChronosense
                 lblProcentueel.Text = "0." & Microsoft.VisualBasic.Right(strCalc, 1)
             End If
 
-            ' "" and "." cannot convert to a number for the cost multiplication.
+            ' An empty cost or a lone "." leaves the total as it is.
             If Not txtCost.Text = "" And Not txtCost.Text = "." Then
 
-                lblTotalSavingCost.Text = lblBesparing.Text * txtCost.Text
+                lblTotalSavingCost.Text = lblBesparing.Text * Val(txtCost.Text)
 
             End If
         End If
@@ -650,7 +651,9 @@ Partial Public Class frmChronosense
             Else
                 MsgBox(Language(SelectedApplicationLanguage, 31))
             End If
-        Catch
+        Catch ex As Exception
+            timUsbProgramming.Enabled = True
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -693,7 +696,7 @@ Partial Public Class frmChronosense
 
                     ' A unit is programmed only if it shows a different name and a unit was
                     ' previously seen as removed. A matching name is marked green.
-                    If Not ComportResult = txtDimregime.Text Then
+                    If Not ComportResult = Mid(txtDimregime.Text & "                ", 1, 16) Then
                         If GangProgrammingState = GangProgrammingStateEnum.UnitReplaced Then
                             GangProgrammingState = GangProgrammingStateEnum.UnitReadyToProgrammed
                         End If

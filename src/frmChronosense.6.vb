@@ -48,10 +48,10 @@ Partial Public Class frmChronosense
     End Sub
 
     Private Sub txtCost_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCost.TextChanged
-        ' "......" is the placeholder for no value. A lone "." is excluded because CDbl cannot
-        ' convert it. Example: savings 120 times cost 0.25 shows 30.
+        ' "......" is the placeholder for no value, and so is a lone ".". Val reads the cost with
+        ' a decimal point in any culture. Example: savings 120 times cost 0.25 shows 30.
         If txtCost.Text <> "" And txtCost.Text <> "." And lblBesparing.Text <> "......" Then
-            lblTotalSavingCost.Text = CDbl(lblBesparing.Text) * CDbl(txtCost.Text)
+            lblTotalSavingCost.Text = CDbl(lblBesparing.Text) * Val(txtCost.Text)
         Else
             lblTotalSavingCost.Text = "......"
         End If

@@ -81,6 +81,13 @@ Public Class ChronosenseCableTests
             Assert.True(PumpUntil(Function() Puts(device).Length = 1))
             Pump(1500)
             Assert.Equal({";PUT,Gang            ,TO,793,874,0301FFFF"}, Puts(device))
+            ' The unit just programmed comes back: it already holds the schedule.
+            Attached = False
+            Assert.True(PumpUntil(Function() form.Text.EndsWith("(No unit connected)")))
+            Attached = True
+            Assert.True(PumpUntil(Function() form.Text.EndsWith("(Gang            )")))
+            Pump(1500)
+            Assert.Single(Puts(device))
             CloseAll()
         End Using
     End Sub

@@ -21,14 +21,36 @@ Public Class ChronosenseTests
         Return IO.Path.Combine(ProgramFolder.Path, "C:\DynadimmerDimmingShapes\" & name & ".dta")
     End Function
 
+    ''' <summary>
+    ''' Chronosense needs none of the Asia Pacific files, and the offset chosen last is chosen again
+    ''' when the window is opened anew.
+    ''' </summary>
     <Fact>
     Public Sub WelcomeOpensChronosenseWithItsTables()
-        Dim form = Chronosense()
+        Dim apData = IO.Path.Combine(ProgramFolder.Path, "DynadimmerDataFile_AP.txt")
+        IO.File.Move(apData, apData & ".away")
+        Dim form As frmChronosense
+        Try
+            Using boxes As New MessageBoxes()
+                form = Chronosense()
+            End Using
+        Finally
+            IO.File.Move(apData & ".away", apData)
+        End Try
         Assert.Equal({"LED-INTA-0350C-105-DNM", "LED-INTA-0700C-210-DNM", "HPS-100W-ELECTRONIC"}, form.cmbLampType.Items.Cast(Of String)())
         Assert.Equal({"Canada", "United States", "Mexico"}, form.cmbCountryList.Items.Cast(Of String)())
         Assert.Equal({"Halifax NS", "Montreal QC", "Toronto ON", "Vancouver BC"}, form.cmbMidnightOffset.Items.Cast(Of String)())
         Assert.Equal("Lamp selection", form.grpLampSelectie.Text)
         Assert.Equal("SENSOR + TIMER", form.RadioButton2.Text)
+
+        form.cmbCountryList.Text = "United States"
+        form.cmbMidnightOffset.Text = "Boston MA"
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            form.SetUpButton.PerformClick()
+        End Using
+        Global.GarmeTro.My.MyProject.Forms.Welcome.OK.PerformClick()
+        form = CType(Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Visible), frmChronosense)
+        Assert.Equal({"United States", "Boston MA"}, {form.cmbCountryList.Text, form.cmbMidnightOffset.Text})
         CloseAll()
     End Sub
 
@@ -48,6 +70,19 @@ Public Class ChronosenseTests
         Assert.Equal({"33", "29", "4", "13.7"}, {form.lblMax.Text, form.lblDim.Text, form.lblBesparing.Text, form.lblProcentueel.Text})
         form.txtCost.Text = "0.5"
         Assert.Equal("2", form.lblTotalSavingCost.Text)
+        ' The cost takes a decimal point whatever the culture; pasted text counts as nothing.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("nl-NL")
+        Try
+            form.txtCost.Text = "0.25"
+            Assert.Equal("1", form.lblTotalSavingCost.Text)
+            Raise(form, "trbTijd2_Scroll")
+            Assert.Equal("1", form.lblTotalSavingCost.Text)
+            form.txtCost.Text = "none"
+            Assert.Equal("0", form.lblTotalSavingCost.Text)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         CloseAll()
     End Sub
 
