@@ -237,6 +237,7 @@ Partial Public Class frmDynaDimmer
                 End If
             Else
                 ' Files whose name does not contain ".dta" get this message and are not read.
+                SR.Close()
                 MsgBox(Language(SelectedApplicationLanguage, 91))
             End If
         End If

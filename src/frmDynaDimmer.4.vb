@@ -371,7 +371,7 @@ Partial Public Class frmDynaDimmer
                 tEind1 = Mid(vStr, 1, 1)
 
 
-                vInt1 = vInt2 = vInt3 = vInt4 = 0
+                vInt1 = 0 : vInt2 = 0 : vInt3 = 0 : vInt4 = 0
                 If "0" <= tEind1 And tEind1 <= "9" Then vInt1 = CInt(tEind1)
                 If "A" <= tEind1 And tEind1 <= "F" Then vInt1 = 10 + Asc(tEind1) - Asc("A")
                 If "a" <= tEind1 And tEind1 <= "f" Then vInt1 = 10 + Asc(tEind1) - Asc("a")

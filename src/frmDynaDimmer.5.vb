@@ -193,10 +193,12 @@ Partial Public Class frmDynaDimmer
         End If
 
         ' This is also reached when the lookup failed, in which case nothing on the form was
-        ' updated. The flag is reset so the next read starts without the error.
+        ' updated. The flag is reset so the next read starts without the error, and the table of
+        ' an earlier read is dropped, so that no upgrade is offered for this one.
         If LampTypeError = True Then
             MessageBox.Show(Language(SelectedApplicationLanguage, 82))
             LampTypeError = False
+            CurrentDataBaseID = 0
         End If
 
     End Sub
@@ -409,7 +411,7 @@ Partial Public Class frmDynaDimmer
         ' The five level bytes sit at DataStart + 7, + 14 and so on. With DataStart 11 these are
         ' characters 18, 25, 32, 39 and 46, the same fields UpdateGraphWithNewValues reads.
         For vCounter2 = 1 To 5
-            vLamptypeValue = HexToInt(Mid(ReceivedString, DataStart + vCounter2 * 7, 2)) / 2
+            vLamptypeValue = HexToInt(Mid(ReceivedString, DataStart + vCounter2 * 7, 2)) \ 2
 
             ' A level is accepted when a column equals it and the next column differs, that is, at
             ' the last of a run of equal values. An empty next column, or no match before column
@@ -434,7 +436,7 @@ Partial Public Class frmDynaDimmer
             ' The row found in Data is reused here and for Data1, so all three tables must keep
             ' each lamp type in the same row.
             For vCounter2 = 1 To 5
-                vLamptypeValue = HexToInt(Mid(ReceivedString, DataStart + vCounter2 * 7, 2)) / 2
+                vLamptypeValue = HexToInt(Mid(ReceivedString, DataStart + vCounter2 * 7, 2)) \ 2
                 For vCounter = 3 To 23
                     If Data2(vCounter1, vCounter + 1) = "" Then
                         LampTypeError = True
@@ -451,7 +453,7 @@ Partial Public Class frmDynaDimmer
             LampTypeError = False
             vChangedDataBase = 1
             For vCounter2 = 1 To 5
-                vLamptypeValue = HexToInt(Mid(ReceivedString, DataStart + vCounter2 * 7, 2)) / 2
+                vLamptypeValue = HexToInt(Mid(ReceivedString, DataStart + vCounter2 * 7, 2)) \ 2
                 For vCounter = 3 To 23
                     If Data1(vCounter1, vCounter + 1) = "" Then
                         LampTypeError = True

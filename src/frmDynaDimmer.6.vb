@@ -9,6 +9,7 @@ Partial Public Class frmDynaDimmer
         Dim OffsetCode As Integer
         Dim sr As New System.IO.StreamReader(ofdSelectFile.FileName)
         If InStr(ofdSelectFile.FileName, ".dta") = 0 Then
+            sr.Close()
             MsgBox(Language(SelectedApplicationLanguage, 91))
         Else
             InputData = sr.ReadLine
@@ -210,9 +211,9 @@ Partial Public Class frmDynaDimmer
                     Exit For
                 End If
             Next
-            ' Reaching 100 counts as not found, so a match in row 100 is rejected as well.
-            ' Returning early or having empty text gives index 0.
-            If r >= 100 Then
+            ' Running past row 100 counts as not found. Returning early or having empty text gives
+            ' index 0.
+            If r > 100 Then
                 MsgBox(Language(SelectedApplicationLanguage, 36))
                 Exit Function
             End If
@@ -323,13 +324,13 @@ Partial Public Class frmDynaDimmer
             pnlMinimum.Visible = False
             Exit Sub
         Else
-            ' Reaching 100 counts as not found, and the minimum-level panel is then hidden.
+            ' Running past row 100 counts as not found, and the minimum-level panel is then hidden.
             For iLampTypeIndex = 1 To 100
                 If Data(iLampTypeIndex, 2) = cmbLampType.Text Then
                     Exit For
                 End If
             Next
-            If iLampTypeIndex >= 100 Then
+            If iLampTypeIndex > 100 Then
                 pnlMinimum.Visible = False
                 Exit Sub
             Else
@@ -412,7 +413,7 @@ Partial Public Class frmDynaDimmer
                 lblProcentueel.Text = "0." & Strings.Right(Besparing, 1)
             End If
             If (txtCost.Text = "") = False And (txtCost.Text = ".") = False Then
-                lblTotalSavingCost.Text = lblBesparing.Text * txtCost.Text
+                lblTotalSavingCost.Text = lblBesparing.Text * Val(txtCost.Text)
             End If
         End If
 

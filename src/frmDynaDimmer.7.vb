@@ -453,8 +453,9 @@ Partial Class frmDynaDimmer
                 ProgramDimRegimeUSB()
                 timUsbProgramming.Enabled = True
             End If
-        Catch
-
+        Catch ex As Exception
+            timUsbProgramming.Enabled = True
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -494,7 +495,7 @@ Partial Class frmDynaDimmer
                     vText = vText.Substring(6)
                     vText = vText.Remove(16)
                     AdjustTitleText(vText)
-                    If vText <> txtDimregime.Text Then
+                    If vText <> Mid(txtDimregime.Text & "----------------", 1, 16) Then
                         ' The state is left unchanged, so a different name on a unit never seen
                         ' removed does not start programming. Exceptions from a reply that is too
                         ' short are swallowed here.
@@ -561,8 +562,9 @@ Partial Class frmDynaDimmer
                             ProgramDimRegimeUSB()
                             timUsbProgramming.Enabled = True
                         End If
-                    Catch
-
+                    Catch ex As Exception
+                        timUsbProgramming.Enabled = True
+                        MsgBox(ex.Message)
                     End Try
                 End If
             End If
@@ -608,10 +610,10 @@ Partial Class frmDynaDimmer
 
     Private Sub txtCost_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCost.TextChanged
 
-        ' An empty cost or a lone "." would make CDbl throw, and "......" means no saving has been
-        ' calculated yet.
+        ' An empty cost or a lone "." is no cost, and "......" means no saving has been calculated
+        ' yet. Val reads the cost with a decimal point in any culture.
         If (txtCost.Text <> "") And (txtCost.Text <> ".") And (lblBesparing.Text <> "......") Then
-            lblTotalSavingCost.Text = CDbl(lblBesparing.Text) * CDbl(txtCost.Text)
+            lblTotalSavingCost.Text = CDbl(lblBesparing.Text) * Val(txtCost.Text)
         Else
             lblTotalSavingCost.Text = "......"
         End If

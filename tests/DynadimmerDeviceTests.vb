@@ -73,6 +73,13 @@ Public Class DynadimmerDeviceTests
             Assert.True(PumpUntil(Function() Sent(device, ";PUT,").Length = 2))
             Pump(1000)
             Assert.Equal(2, Sent(device, ";PUT,").Length)
+            ' The unit just programmed comes back: it already holds the schedule.
+            Attached = False
+            Assert.True(PumpUntil(Function() form.Text.EndsWith("(No unit connected)")))
+            Attached = True
+            Assert.True(PumpUntil(Function() form.Text.EndsWith("(Gang------------)")))
+            Pump(1000)
+            Assert.Equal(2, Sent(device, ";PUT,").Length)
             CloseAll()
         End Using
     End Sub
@@ -116,6 +123,20 @@ Public Class DynadimmerDeviceTests
             Assert.True(PumpUntil(Function() form.txtDimregime.Text = "Stored----------"))
             Assert.Equal({"LED-INTA-0350C-105-DNM", "Amsterdam"}, {form.cmbLampType.Text, form.cmbMidnightOffset.Text})
             Assert.Equal({20, 6, 6, 6, 20}, {form.trbNiveau1.Value, form.trbNiveau2.Value, form.trbNiveau3.Value, form.trbNiveau4.Value, form.trbNiveau5.Value})
+
+            ' A slot from an older table, kept as it is, then one whose lamp is unknown: only the
+            ' lamp is reported, with no offer to upgrade the slot.
+            Slots("A") = "Old-------------,F2,634,82,78D,82,86E,82,940,F2,0202FFFF"
+            Slots("C") = "Unknown---------,F8,634,80,78D,54,86E,80,940,F8,0902FFFF"
+            Using boxes As New MessageBoxes(DialogResult.No)
+                form.cmdOphalenA.PerformClick()
+                Assert.True(PumpUntil(Function() boxes.Texts.Count = 1))
+                form.cmdOphalenC.PerformClick()
+                Assert.True(PumpUntil(Function() boxes.Texts.Count >= 2))
+                Pump(1500)
+                Assert.Equal("Cannot find lamp type in lookup database!", boxes.Texts.Last())
+                Assert.Equal(2, boxes.Texts.Count)
+            End Using
             CloseAll()
         End Using
     End Sub

@@ -60,6 +60,16 @@ Public Class DynadimmerTests
         Assert.Equal({"33", "18", "15", "44.8"}, {form.lblMax.Text, form.lblDim.Text, form.lblBesparing.Text, form.lblProcentueel.Text})
         form.txtCost.Text = "0.5"
         Assert.Equal("7.5", form.lblTotalSavingCost.Text)
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("nl-NL")
+        Try
+            form.txtCost.Text = "0.2"
+            Assert.Equal("3", form.lblTotalSavingCost.Text)
+            Raise(form, "trbTijd2_Scroll")
+            Assert.Equal("3", form.lblTotalSavingCost.Text)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         CloseAll()
     End Sub
 
@@ -84,10 +94,12 @@ Public Class DynadimmerTests
     ''' <summary>
     ''' Levels that only an older table holds (v2.x: 121 and 65, v1.3: 123 and 63 for 100 and 50 %)
     ''' are found on opening, and the upgrade rewrites the file with the current table's 124 and 64.
+    ''' A level byte is twice the level, and an odd one is read as the level below.
     ''' </summary>
     <Theory>
     <InlineData("F2", "82")>
     <InlineData("F6", "7E")>
+    <InlineData("F3", "83")>
     Public Sub ScheduleFromAnOlderTableIsUpgradedOnOpening(ByVal full As String, ByVal half As String)
         Dim file = ShapeFile("Old-------------")
         IO.File.WriteAllText(file, $"Old-------------,{full},634,{half},78D,{half},86E,{half},940,{full},0202FFFF" & vbCr & vbCrLf)
