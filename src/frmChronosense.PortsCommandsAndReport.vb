@@ -1,10 +1,6 @@
-Imports dll_Dim_Regime_Control
 Imports System.IO
 Imports System.IO.Ports
 Imports System.Threading.Thread
-Imports Microsoft.Office.Interop
-Imports System.Deployment.Application
-Imports SetupChronosense
 
 Partial Public Class frmChronosense
     Inherits System.Windows.Forms.Form

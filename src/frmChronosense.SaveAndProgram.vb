@@ -1,5 +1,3 @@
-Imports Microsoft.Office.Interop
-
 Partial Public Class frmChronosense
     Inherits System.Windows.Forms.Form
 
@@ -8,7 +6,6 @@ Partial Public Class frmChronosense
 
         Dim sRead As IO.StreamReader = New IO.StreamReader(ofdSelectFile.FileName)
         Dim MidnightOffsetCode As Integer
-        Dim offsetcode As Integer
         Dim lampcode As Integer
         Dim sline As String
         Dim style As String
@@ -189,7 +186,6 @@ Partial Public Class frmChronosense
     End Function
 
     Private Sub SaveAllDataToFile()
-        Dim aTaString As String
         Dim SingleChar As Char
         Dim i, ASCIIvalue, lamptypeindex As Integer
         Dim style As String

@@ -1,9 +1,7 @@
 Option Explicit On
 
-Imports GarmeTro.NiceDimmingShape
 Imports System
 Imports System.Runtime.InteropServices.Marshal
-Imports GarmeTro.DimmingShapeGeneration
 Imports System.Threading
 
 
