@@ -27,7 +27,7 @@ Public Class Welcome
         Dim InputString As String
         Dim i As Integer
         Dim Index As Integer
-        Dim MyText As Object
+        Dim MyText As StreamReader
         Dim CheckSum As Double
         Dim TempString As String
 

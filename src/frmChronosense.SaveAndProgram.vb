@@ -330,7 +330,7 @@ Partial Public Class frmChronosense
         Else
             pnlMinimum.Top = pnlOmtrek.Top + pnlOmtrek.Height - pnlOmtrek.Height / 20 * (a - 2)
         End If
-        MinimumDimLevelPercentage = ((a - 2 - 0) / 2) * 10
+        MinimumDimLevelPercentage = ((a - 2) / 2) * 10
 
         'Bereken besparing
         'Bereken start en stop /dim niveaus

@@ -293,26 +293,23 @@ Partial Public Class frmChronosense
         Dim lHelpTime2 As Integer
         Dim lModeString As String
         Dim lHelpval As Integer
-        Dim lHelpString As String
-        lHelpString = ""
-        lHelpString = ReceivedString
         ' Field layout by 1-based position: 1–16 regime text, 18–19 mode, 21–23 and 25–27 the two
         ' switching times, 29–30 lamp type, 31–32 the value passed to MidnightOffsetIndexCount.
         ' Mid returns an empty string past the end, and HexToInt reads that as 0.
-        lLampType = HexToInt(Mid(lHelpString, 29, 2))
+        lLampType = HexToInt(Mid(ReceivedString, 29, 2))
         ' Lamp types above 100 are replaced by type 1 before the lookup.
         If lLampType > 100 Then
             lLampType = 1
         End If
-        If HexToInt(Mid(lHelpString, 31, 2)) <= 255 Then
-            MidnightOffsetIndexCount(HexToInt(Mid(lHelpString, 31, 2)))
+        If HexToInt(Mid(ReceivedString, 31, 2)) <= 255 Then
+            MidnightOffsetIndexCount(HexToInt(Mid(ReceivedString, 31, 2)))
         Else
             MidnightOffsetIndexCount(5)
         End If
         ' The field counts minutes from 2048. Adding 540 (the nine hours from 15:00 to midnight)
         ' and dividing by 15 gives the slider step. With O at 0, field "800" (2048) gives step 36,
         ' shown as 12:00 AM.
-        lHelpval = (HexToInt(Mid(lHelpString, 21, 3)) - 2048 + O + 540) \ 15
+        lHelpval = (HexToInt(Mid(ReceivedString, 21, 3)) - 2048 + O + 540) \ 15
         ' A step outside the slider range falls back to step 0 (3:00 PM) instead of raising an
         ' error.
         If lHelpval < trbTijd1.Minimum Or lHelpval > trbTijd1.Maximum Then
@@ -320,13 +317,13 @@ Partial Public Class frmChronosense
         Else
             trbTijd1.Value = lHelpval
         End If
-        lHelpval = (HexToInt(Mid(lHelpString, 25, 3)) - 2048 + O + 540) \ 15
+        lHelpval = (HexToInt(Mid(ReceivedString, 25, 3)) - 2048 + O + 540) \ 15
         If lHelpval < trbTijd2.Minimum Or lHelpval > trbTijd2.Maximum Then
             trbTijd2.Value = 0
         Else
             trbTijd2.Value = lHelpval
         End If
-        txtDimregime.Text = Mid(lHelpString, 1, 16)
+        txtDimregime.Text = Mid(ReceivedString, 1, 16)
 
         ' Only rows 1 to 100 count as found. The loop also reads row 101, so Data needs that row,
         ' and a match there is still treated as not found.
@@ -367,7 +364,7 @@ Partial Public Class frmChronosense
             txtStopTijd2.Text = lHelpTime1 & ":" & Strings.Right("0" & lHelpTime2, 2) & " AM"
         End If
 
-        lModeString = Mid(lHelpString, 18, 2)
+        lModeString = Mid(ReceivedString, 18, 2)
         If lModeString = "SO" Then
             RadioButton1.Checked = True
         ElseIf lModeString = "TS" Then

@@ -78,7 +78,7 @@ Partial Public Class frmChronosense
                     ' Time fields are 3 hex digits with 2048 as the zero point, shifted by O and
                     ' 540, then divided into 15-minute steps. With O at 38 as set in New, "800"
                     ' gives (0 + 38 + 540) \ 15 = 38.
-                    TimeCount = (((HexToInt(Mid(ReadedLine, 23, 3)) - CLng(2048)) + O + 540) \ 15) 'start & stop lamp
+                    TimeCount = ((HexToInt(Mid(ReadedLine, 23, 3)) - 2048 + O + 540) \ 15) 'start & stop lamp
                     ' Assigning an out-of-range TrackBar.Value throws, so out-of-range readings
                     ' fall back to step 0 instead.
                     If TimeCount < trbTijd1.Minimum Or TimeCount > trbTijd1.Maximum Then
@@ -87,7 +87,7 @@ Partial Public Class frmChronosense
                         trbTijd1.Value = TimeCount
                     End If
 
-                    TimeCount = (((HexToInt(Mid(ReadedLine, 27, 3)) - CLng(2048)) + O + 540) \ 15) 'start & stop lamp
+                    TimeCount = ((HexToInt(Mid(ReadedLine, 27, 3)) - 2048 + O + 540) \ 15) 'start & stop lamp
                     If TimeCount < trbTijd2.Minimum Or TimeCount > trbTijd2.Maximum Then
                         trbTijd2.Value = 0
                     Else
@@ -172,7 +172,7 @@ Partial Public Class frmChronosense
     Public Sub New()
         Dim LineText As String
         Dim ItemIndex, Index, LineNumber As Integer
-        Dim Reader As Object
+        Dim Reader As System.IO.StreamReader
         Dim CheckSum As Double
         Dim CheckLine As String
         Dim ScreenHeight, ScreenWidth As Integer

@@ -24,11 +24,8 @@ Partial Public Class frmDynaDimmer
         Dim SLoop As Integer
         Dim SValue1 As Integer
 
-        Dim LocalReceivedString As String
-        LocalReceivedString = ""
-        LocalReceivedString = ReceivedString
 
-        SLampType = HexToInt(Mid(LocalReceivedString, 49, 2))
+        SLampType = HexToInt(Mid(ReceivedString, 49, 2))
         ' Lamp types above 100 fall back to type 1 before the table lookup.
         If SLampType > 100 Then SLampType = 1
 
@@ -44,60 +41,60 @@ Partial Public Class frmDynaDimmer
             cmbLampType.Text = Data(SLoop, 2)
         End If
 
-        If HexToInt(Mid(LocalReceivedString, 51, 2)) <= 255 Then
+        If HexToInt(Mid(ReceivedString, 51, 2)) <= 255 Then
             ' The raw offset byte is the row index into MidNightOffset. Column 1 holds a 1-based
             ' combo position, hence the minus 1.
-            cmbMidnightOffset.SelectedIndex = MidNightOffset(HexToInt(Mid(LocalReceivedString, 51, 2)), 1) - 1
+            cmbMidnightOffset.SelectedIndex = MidNightOffset(HexToInt(Mid(ReceivedString, 51, 2)), 1) - 1
         Else                ' default = None
             cmbMidnightOffset.SelectedIndex = MidNightOffset(1, 1) - 1
         End If
         ' This must run before the CalculateValue calls. It picks CurrentDataBaseID, which selects
         ' the table CalculateValue reads, and it may set LampTypeError, which skips every slider
         ' and label update below.
-        CheckDimmingShapeData(SLampType, LocalReceivedString, 11)
+        CheckDimmingShapeData(SLampType, ReceivedString, 11)
 
         If LampTypeError = False Then
 
             ' <1> 0.5% = 1, 100% = 199
-            trbNiveau1.Value = CalculateValue(SLampType, HexToInt(Mid(LocalReceivedString, 18, 2)) \ 2)
-            trbNiveau2.Value = CalculateValue(SLampType, HexToInt(Mid(LocalReceivedString, 25, 2)) \ 2)
-            trbNiveau3.Value = CalculateValue(SLampType, HexToInt(Mid(LocalReceivedString, 32, 2)) \ 2)
-            trbNiveau4.Value = CalculateValue(SLampType, HexToInt(Mid(LocalReceivedString, 39, 2)) \ 2)
-            trbNiveau5.Value = CalculateValue(SLampType, HexToInt(Mid(LocalReceivedString, 46, 2)) \ 2)
+            trbNiveau1.Value = CalculateValue(SLampType, HexToInt(Mid(ReceivedString, 18, 2)) \ 2)
+            trbNiveau2.Value = CalculateValue(SLampType, HexToInt(Mid(ReceivedString, 25, 2)) \ 2)
+            trbNiveau3.Value = CalculateValue(SLampType, HexToInt(Mid(ReceivedString, 32, 2)) \ 2)
+            trbNiveau4.Value = CalculateValue(SLampType, HexToInt(Mid(ReceivedString, 39, 2)) \ 2)
+            trbNiveau5.Value = CalculateValue(SLampType, HexToInt(Mid(ReceivedString, 46, 2)) \ 2)
 
             ' 1:15 => 45 and 01:00 => 947
 
             ' tijd1 = ( < ) - 2048 ' time are needed in minutes : 1 minute = 1, 24 hours = 1440
 
-            SValue1 = (HexToInt(Mid(LocalReceivedString, 21, 3)) - 2048 + O + 540) \ 15
+            SValue1 = (HexToInt(Mid(ReceivedString, 21, 3)) - 2048 + O + 540) \ 15
             If SValue1 < trbTijd1.Minimum Or SValue1 > trbTijd1.Maximum Then
                 trbTijd1.Value = 0
             Else
                 trbTijd1.Value = SValue1
             End If
 
-            SValue1 = (HexToInt(Mid(LocalReceivedString, 28, 3)) - 2048 + O + 540) \ 15
+            SValue1 = (HexToInt(Mid(ReceivedString, 28, 3)) - 2048 + O + 540) \ 15
             If SValue1 < trbTijd2.Minimum Or SValue1 > trbTijd2.Maximum Then
                 trbTijd2.Value = 0
             Else
                 trbTijd2.Value = SValue1
             End If
 
-            SValue1 = (HexToInt(Mid(LocalReceivedString, 35, 3)) - 2048 + O + 540) \ 15
+            SValue1 = (HexToInt(Mid(ReceivedString, 35, 3)) - 2048 + O + 540) \ 15
             If SValue1 < trbTijd3.Minimum Or SValue1 > trbTijd3.Maximum Then
                 trbTijd3.Value = 0
             Else
                 trbTijd3.Value = SValue1
             End If
 
-            SValue1 = (HexToInt(Mid(LocalReceivedString, 42, 3)) - 2048 + O + 540) \ 15
+            SValue1 = (HexToInt(Mid(ReceivedString, 42, 3)) - 2048 + O + 540) \ 15
             If SValue1 < trbTijd4.Minimum Or SValue1 > trbTijd4.Maximum Then
                 trbTijd4.Value = 0
             Else
                 trbTijd4.Value = SValue1
             End If
 
-            txtDimregime.Text = Mid(LocalReceivedString, 1, 16)
+            txtDimregime.Text = Mid(ReceivedString, 1, 16)
             Call AdjustTrackBars()
 
             Call AdjustGrafiek()

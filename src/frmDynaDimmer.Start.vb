@@ -14,7 +14,7 @@ Partial Public Class frmDynaDimmer
 
         Dim TextLine As String
         Dim Idx, i, Row As Integer
-        Dim Reader As Object
+        Dim Reader As StreamReader
         Dim Checksum As Double
         Dim ChecksumLine As String
         Dim ScreenHeight As Integer = Screen.PrimaryScreen.Bounds.Height
