@@ -487,7 +487,7 @@ Partial Public Class frmChronosense
 
     Private Sub AdjustTitleText(ByVal SomeExtraText As String)
         If SomeExtraText <> "" Then
-            Me.Text = "Chronosense programmer V1.1.4   (" & SomeExtraText & ")"
+            Me.Text = TitleString & "   (" & SomeExtraText & ")"
         Else
             Me.Text = TitleString
         End If

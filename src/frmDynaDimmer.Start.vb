@@ -490,21 +490,21 @@ Partial Public Class frmDynaDimmer
     Private Sub AdjustTitleText(ByVal SomeExtraText As String)
         If My.Settings.SelectedRegion = 0 Then
             If SomeExtraText <> "" Then
-                Me.Text = "Dynadimmer programmer V3.3.6 - Asia Pacific   (" + SomeExtraText + ")"
+                Me.Text = TitleString & " - Asia Pacific   (" + SomeExtraText + ")"
             Else
-                Me.Text = "Dynadimmer programmer V3.3.6 - Asia Pacific"
+                Me.Text = TitleString & " - Asia Pacific"
             End If
         ElseIf My.Settings.SelectedRegion = 1 Then
             If SomeExtraText <> "" Then
-                Me.Text = "Dynadimmer programmer V3.3.6 - Europe   (" + SomeExtraText + ")"
+                Me.Text = TitleString & " - Europe   (" + SomeExtraText + ")"
             Else
-                Me.Text = "Dynadimmer programmer V3.3.6 - Europe"
+                Me.Text = TitleString & " - Europe"
             End If
         Else
             If SomeExtraText <> "" Then
-                Me.Text = "Dynadimmer programmer V3.3.6 - North America   (" + SomeExtraText + ")"
+                Me.Text = TitleString & " - North America   (" + SomeExtraText + ")"
             Else
-                Me.Text = "Dynadimmer programmer V3.3.6 - North America"
+                Me.Text = TitleString & " - North America"
             End If
         End If
     End Sub
