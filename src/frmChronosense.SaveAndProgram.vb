@@ -10,7 +10,7 @@ Partial Public Class frmChronosense
         Dim sline As String
         Dim style As String
         Dim i, j As Integer
-        Dim Minutes As Integer
+        Dim TimeCount As Integer
 
         If InStr(ofdSelectFile.FileName, ".dta") <> 0 Then
             sline = sRead.ReadLine()
@@ -60,23 +60,23 @@ Partial Public Class frmChronosense
 
                 ' This reverses the save encoding 2048 + step * 15 - 540 - O. For example, with O
                 ' = 0 the value 1658 gives (1658 - 2048 + 540) \ 15 = step 10.
-                Minutes = ((HexToInt(Mid(sline, 23, 3)) - 2048 + O + 540) \ 15)
+                TimeCount = ((HexToInt(Mid(sline, 23, 3)) - 2048 + O + 540) \ 15)
 
 
                 ' Setting a TrackBar value outside Minimum..Maximum throws, so an out-of-range
                 ' time falls back to step 0.
-                If Minutes < trbTijd1.Minimum Or Minutes > trbTijd1.Maximum Then
+                If TimeCount < trbTijd1.Minimum Or TimeCount > trbTijd1.Maximum Then
                     trbTijd1.Value = 0
                 Else
-                    trbTijd1.Value = Minutes
+                    trbTijd1.Value = TimeCount
                 End If
 
-                Minutes = ((HexToInt(Mid(sline, 27, 3)) - 2048 + O + 540) \ 15)
+                TimeCount = ((HexToInt(Mid(sline, 27, 3)) - 2048 + O + 540) \ 15)
 
-                If Minutes < trbTijd2.Minimum Or Minutes > trbTijd2.Maximum Then
+                If TimeCount < trbTijd2.Minimum Or TimeCount > trbTijd2.Maximum Then
                     trbTijd2.Value = 0
                 Else
-                    trbTijd2.Value = Minutes
+                    trbTijd2.Value = TimeCount
                 End If
 
                 txtDimregime.Text = Mid(sline, 3, 16)
@@ -100,37 +100,37 @@ Partial Public Class frmChronosense
                 ' Each step is 15 minutes and step 0 is 15:00, so this is the hour, wrapped past
                 ' midnight. For example, step 37 gives 9 + 15 = 24, which becomes 0, shown as
                 ' 12:15 AM.
-                Minutes = (trbTijd1.Value \ 4) + 15
-                If Minutes >= 24 Then
-                    Minutes = Minutes - 24
+                TimeCount = (trbTijd1.Value \ 4) + 15
+                If TimeCount >= 24 Then
+                    TimeCount = TimeCount - 24
                 End If
                 j = (trbTijd1.Value Mod 4) * 15
 
-                If Minutes = 0 Then
+                If TimeCount = 0 Then
                     txtStopTijd1.Text = "12:" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " AM"
-                ElseIf Minutes > 12 Then
-                    txtStopTijd1.Text = CStr(Minutes - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " PM"
+                ElseIf TimeCount > 12 Then
+                    txtStopTijd1.Text = CStr(TimeCount - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " PM"
                 Else
-                    txtStopTijd1.Text = CStr(Minutes) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " AM"
+                    txtStopTijd1.Text = CStr(TimeCount) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " AM"
                 End If
 
                 ' The second band starts where the first band stops.
                 txtStartTijd2.Text = txtStopTijd1.Text
 
 
-                Minutes = (trbTijd2.Value \ 4) + 15
-                If Minutes >= 24 Then
-                    Minutes = Minutes - 24
+                TimeCount = (trbTijd2.Value \ 4) + 15
+                If TimeCount >= 24 Then
+                    TimeCount = TimeCount - 24
                 End If
 
                 j = (trbTijd2.Value Mod 4) * 15
 
-                If Minutes = 0 Then
+                If TimeCount = 0 Then
                     txtStopTijd2.Text = "12:" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " AM"
-                ElseIf Minutes > 12 Then
-                    txtStopTijd2.Text = CStr(Minutes - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " PM"
+                ElseIf TimeCount > 12 Then
+                    txtStopTijd2.Text = CStr(TimeCount - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " PM"
                 Else
-                    txtStopTijd2.Text = CStr(Minutes) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " AM"
+                    txtStopTijd2.Text = CStr(TimeCount) & ":" & Microsoft.VisualBasic.Right("0" & CStr(j), 2) & " AM"
                 End If
                 style = Mid(sline, 20, 2)
 

@@ -335,7 +335,7 @@ Partial Public Class frmDynaDimmer
                 Exit Sub
             Else
                 pnlMinimum.Visible = True
-                d = iLampTypeIndex
+                LampTypeRow = iLampTypeIndex
             End If
         End If
         Dim Minimum, Maximum As Integer
@@ -345,8 +345,8 @@ Partial Public Class frmDynaDimmer
         ' This finds the first level column whose next value is larger. The panel line is drawn
         ' 1/20 of the height per column above the bottom, so column 6 sits 4/20 up.
         For iLampTypeIndex = 3 To 22
-            Minimum = Data(d, iLampTypeIndex)
-            Maximum = Data(d, iLampTypeIndex + 1)
+            Minimum = Data(LampTypeRow, iLampTypeIndex)
+            Maximum = Data(LampTypeRow, iLampTypeIndex + 1)
             If Minimum < Maximum Then
                 Exit For
             End If
@@ -362,18 +362,18 @@ Partial Public Class frmDynaDimmer
         Dim PV1, PV2, PV3, PV4, PV5 As Integer
         Dim PV6, PV7, PV8, PV9, PV10 As Integer
         ' Power columns are 20 after the level columns, so 60 % reads column 34.
-        PV1 = Data(d, 2 + (CInt(txtPercentage1.Text) / 5) + 20)
-        PV2 = Data(d, 2 + (CInt(txtPercentage2.Text) / 5) + 20)
-        PV3 = Data(d, 2 + (CInt(txtPercentage3.Text) / 5) + 20)
-        PV4 = Data(d, 2 + (CInt(txtPercentage4.Text) / 5) + 20)
-        PV5 = Data(d, 2 + (CInt(txtPercentage5.Text) / 5) + 20)
+        PV1 = Data(LampTypeRow, 2 + (CInt(txtPercentage1.Text) / 5) + 20)
+        PV2 = Data(LampTypeRow, 2 + (CInt(txtPercentage2.Text) / 5) + 20)
+        PV3 = Data(LampTypeRow, 2 + (CInt(txtPercentage3.Text) / 5) + 20)
+        PV4 = Data(LampTypeRow, 2 + (CInt(txtPercentage4.Text) / 5) + 20)
+        PV5 = Data(LampTypeRow, 2 + (CInt(txtPercentage5.Text) / 5) + 20)
         ' The reference uses column 42 (100 % power) for every period, which represents the lamp
         ' undimmed all night.
-        PV6 = Data(d, 42)
-        PV7 = Data(d, 42)
-        PV8 = Data(d, 42)
-        PV9 = Data(d, 42)
-        PV10 = Data(d, 42)
+        PV6 = Data(LampTypeRow, 42)
+        PV7 = Data(LampTypeRow, 42)
+        PV8 = Data(LampTypeRow, 42)
+        PV9 = Data(LampTypeRow, 42)
+        PV10 = Data(LampTypeRow, 42)
         Dim PV11, PV12 As Double
         PV11 = 0
         PV12 = 0

@@ -1,7 +1,7 @@
 Partial Public Class frmDynaDimmer
     Inherits System.Windows.Forms.Form
 
-    Private d As Integer
+    Private LampTypeRow As Integer
 
     ''' <summary>
     ''' Loads the schedule named by ofilename into the form. Nothing happens when the name is empty.
@@ -11,9 +11,9 @@ Partial Public Class frmDynaDimmer
 
         Dim k As Integer
         Dim a As Integer
-        Dim EnergyGroup As Integer
-        Dim EnergySubGroup As Integer
-        Dim EnergyMinutesOffSet As Integer
+        Dim Hours As Integer
+        Dim TimeStep As Integer
+        Dim Minutes As Integer
         Dim LampCode As Integer
         Dim OriginalDimRegime As String
 
@@ -46,22 +46,22 @@ Partial Public Class frmDynaDimmer
 
                     ' This searches the table for the code. An empty row ends the table, and
                     ' jumping to 256 marks "not found".
-                    For EnergyGroup = 1 To UBound(MidNightOffset, 1)
-                        If MidNightOffset(EnergyGroup, 1) Is Nothing Then
-                            EnergyGroup = 256
+                    For a = 1 To UBound(MidNightOffset, 1)
+                        If MidNightOffset(a, 1) Is Nothing Then
+                            a = 256
                             Exit For
                         Else
-                            If CDbl(MidNightOffset(EnergyGroup, 1)) = k Then Exit For
+                            If CDbl(MidNightOffset(a, 1)) = k Then Exit For
                         End If
                     Next
 
                     ' An index at or past the last row, including the 256 marker and a finished
                     ' loop, falls back to row 22. The stored table value minus one is used as the
                     ' combo index.
-                    If EnergyGroup >= UBound(MidNightOffset, 1) Then
+                    If a >= UBound(MidNightOffset, 1) Then
                         cmbMidnightOffset.SelectedIndex = CInt(CDbl(MidNightOffset(22, 1)) - 1)
                     Else
-                        cmbMidnightOffset.SelectedIndex = CInt(CDbl(MidNightOffset(EnergyGroup, 1)) - 1)
+                        cmbMidnightOffset.SelectedIndex = CInt(CDbl(MidNightOffset(a, 1)) - 1)
                     End If
 
                     ' The lamp code is the hex byte at positions 51-52. Codes above 100 are forced
@@ -101,33 +101,33 @@ Partial Public Class frmDynaDimmer
                         ' minutes (9 h) and dividing by 15 gives quarter-hour steps from 15:00.
                         ' Example with O = 0: "800" gives (2048 - 2048 + 540) \ 15 = 36, which is
                         ' midnight.
-                        EnergySubGroup = CInt((HexToInt(Mid(OriginalDimRegime, 23, 3)) - 2048 + O + 540) \ 15)
+                        TimeStep = CInt((HexToInt(Mid(OriginalDimRegime, 23, 3)) - 2048 + O + 540) \ 15)
                         ' Out-of-range times fall back to 0 rather than raising on TrackBar.Value.
-                        If EnergySubGroup < trbTijd1.Minimum Or EnergySubGroup > trbTijd1.Maximum Then
+                        If TimeStep < trbTijd1.Minimum Or TimeStep > trbTijd1.Maximum Then
                             trbTijd1.Value = 0
                         Else
-                            trbTijd1.Value = EnergySubGroup
+                            trbTijd1.Value = TimeStep
                         End If
 
-                        EnergySubGroup = CInt((HexToInt(Mid(OriginalDimRegime, 30, 3)) - 2048 + O + 540) \ 15)
-                        If EnergySubGroup < trbTijd2.Minimum Or EnergySubGroup > trbTijd2.Maximum Then
+                        TimeStep = CInt((HexToInt(Mid(OriginalDimRegime, 30, 3)) - 2048 + O + 540) \ 15)
+                        If TimeStep < trbTijd2.Minimum Or TimeStep > trbTijd2.Maximum Then
                             trbTijd2.Value = 0
                         Else
-                            trbTijd2.Value = EnergySubGroup
+                            trbTijd2.Value = TimeStep
                         End If
 
-                        EnergySubGroup = CInt((HexToInt(Mid(OriginalDimRegime, 37, 3)) - 2048 + O + 540) \ 15)
-                        If EnergySubGroup < trbTijd3.Minimum Or EnergySubGroup > trbTijd3.Maximum Then
+                        TimeStep = CInt((HexToInt(Mid(OriginalDimRegime, 37, 3)) - 2048 + O + 540) \ 15)
+                        If TimeStep < trbTijd3.Minimum Or TimeStep > trbTijd3.Maximum Then
                             trbTijd3.Value = 0
                         Else
-                            trbTijd3.Value = EnergySubGroup
+                            trbTijd3.Value = TimeStep
                         End If
 
-                        EnergySubGroup = CInt((HexToInt(Mid(OriginalDimRegime, 44, 3)) - 2048 + O + 540) \ 15)
-                        If EnergySubGroup < trbTijd4.Minimum Or EnergySubGroup > trbTijd4.Maximum Then
+                        TimeStep = CInt((HexToInt(Mid(OriginalDimRegime, 44, 3)) - 2048 + O + 540) \ 15)
+                        If TimeStep < trbTijd4.Minimum Or TimeStep > trbTijd4.Maximum Then
                             trbTijd4.Value = 0
                         Else
-                            trbTijd4.Value = EnergySubGroup
+                            trbTijd4.Value = TimeStep
                         End If
 
                         ' The displayed regime string is the first 16 characters of the unpadded
@@ -147,70 +147,70 @@ Partial Public Class frmDynaDimmer
                         ' Slider step n maps to hour n \ 4 + 15, wrapped past 24, plus (n Mod 4) *
                         ' 15 minutes. Example: 37 gives 9 + 15 = 24, wrapped to 0, and 1 * 15
                         ' minutes, so 00:15.
-                        EnergyGroup = (trbTijd1.Value \ 4) + 15
-                        If EnergyGroup >= 24 Then EnergyGroup = EnergyGroup - 24
-                        EnergyMinutesOffSet = (trbTijd1.Value Mod 4) * 15
+                        Hours = (trbTijd1.Value \ 4) + 15
+                        If Hours >= 24 Then Hours = Hours - 24
+                        Minutes = (trbTijd1.Value Mod 4) * 15
                         ' Region 2 uses a 12-hour clock, where hour 0 shows as 12 AM and hours
                         ' above 12 get PM. Every other region uses a zero-padded 24-hour HH:mm.
                         If My.Settings.SelectedRegion = 2 Then
-                            If EnergyGroup = 0 Then
-                                txtStopTijd1.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
-                            ElseIf EnergyGroup > 12 Then
-                                txtStopTijd1.Text = CStr(EnergyGroup - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " PM"
+                            If Hours = 0 Then
+                                txtStopTijd1.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
+                            ElseIf Hours > 12 Then
+                                txtStopTijd1.Text = CStr(Hours - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " PM"
                             Else
-                                txtStopTijd1.Text = CStr(EnergyGroup) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
+                                txtStopTijd1.Text = CStr(Hours) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
                             End If
                         Else
-                            txtStopTijd1.Text = Microsoft.VisualBasic.Right("0" & CStr(EnergyGroup), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2)
+                            txtStopTijd1.Text = Microsoft.VisualBasic.Right("0" & CStr(Hours), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2)
                         End If
 
                         ' Each segment's stop time is also the next segment's start label, so the
                         ' stop time must be formatted first.
                         txtStartTijd2.Text = txtStopTijd1.Text
-                        EnergyGroup = (trbTijd2.Value \ 4) + 15
-                        If EnergyGroup >= 24 Then EnergyGroup = EnergyGroup - 24
-                        EnergyMinutesOffSet = (trbTijd2.Value Mod 4) * 15
+                        Hours = (trbTijd2.Value \ 4) + 15
+                        If Hours >= 24 Then Hours = Hours - 24
+                        Minutes = (trbTijd2.Value Mod 4) * 15
                         If My.Settings.SelectedRegion = 2 Then
-                            If EnergyGroup = 0 Then
-                                txtStopTijd2.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
-                            ElseIf EnergyGroup > 12 Then
-                                txtStopTijd2.Text = CStr(EnergyGroup - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " PM"
+                            If Hours = 0 Then
+                                txtStopTijd2.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
+                            ElseIf Hours > 12 Then
+                                txtStopTijd2.Text = CStr(Hours - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " PM"
                             Else
-                                txtStopTijd2.Text = CStr(EnergyGroup) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
+                                txtStopTijd2.Text = CStr(Hours) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
                             End If
                         Else
-                            txtStopTijd2.Text = Microsoft.VisualBasic.Right("0" & CStr(EnergyGroup), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2)
+                            txtStopTijd2.Text = Microsoft.VisualBasic.Right("0" & CStr(Hours), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2)
                         End If
                         txtStartTijd3.Text = txtStopTijd2.Text
-                        EnergyGroup = (trbTijd3.Value \ 4) + 15
-                        If EnergyGroup >= 24 Then EnergyGroup = EnergyGroup - 24
-                        EnergyMinutesOffSet = (trbTijd3.Value Mod 4) * 15
+                        Hours = (trbTijd3.Value \ 4) + 15
+                        If Hours >= 24 Then Hours = Hours - 24
+                        Minutes = (trbTijd3.Value Mod 4) * 15
                         If My.Settings.SelectedRegion = 2 Then
-                            If EnergyGroup = 0 Then
-                                txtStopTijd3.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
-                            ElseIf EnergyGroup > 12 Then
-                                txtStopTijd3.Text = CStr(EnergyGroup - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " PM"
+                            If Hours = 0 Then
+                                txtStopTijd3.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
+                            ElseIf Hours > 12 Then
+                                txtStopTijd3.Text = CStr(Hours - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " PM"
                             Else
-                                txtStopTijd3.Text = CStr(EnergyGroup) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
+                                txtStopTijd3.Text = CStr(Hours) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
                             End If
                         Else
-                            txtStopTijd3.Text = Microsoft.VisualBasic.Right("0" & CStr(EnergyGroup), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2)
+                            txtStopTijd3.Text = Microsoft.VisualBasic.Right("0" & CStr(Hours), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2)
                         End If
 
                         txtStartTijd4.Text = txtStopTijd3.Text
-                        EnergyGroup = (trbTijd4.Value \ 4) + 15
-                        If EnergyGroup >= 24 Then EnergyGroup = EnergyGroup - 24
-                        EnergyMinutesOffSet = (trbTijd4.Value Mod 4) * 15
+                        Hours = (trbTijd4.Value \ 4) + 15
+                        If Hours >= 24 Then Hours = Hours - 24
+                        Minutes = (trbTijd4.Value Mod 4) * 15
                         If My.Settings.SelectedRegion = 2 Then
-                            If EnergyGroup = 0 Then
-                                txtStopTijd4.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
-                            ElseIf EnergyGroup > 12 Then
-                                txtStopTijd4.Text = CStr(EnergyGroup - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " PM"
+                            If Hours = 0 Then
+                                txtStopTijd4.Text = "12" & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
+                            ElseIf Hours > 12 Then
+                                txtStopTijd4.Text = CStr(Hours - 12) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " PM"
                             Else
-                                txtStopTijd4.Text = CStr(EnergyGroup) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2) & " AM"
+                                txtStopTijd4.Text = CStr(Hours) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2) & " AM"
                             End If
                         Else
-                            txtStopTijd4.Text = Microsoft.VisualBasic.Right("0" & CStr(EnergyGroup), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(EnergyMinutesOffSet), 2)
+                            txtStopTijd4.Text = Microsoft.VisualBasic.Right("0" & CStr(Hours), 2) & ":" & Microsoft.VisualBasic.Right("0" & CStr(Minutes), 2)
                         End If
                         txtStartTijd5.Text = txtStopTijd4.Text
 
