@@ -5,8 +5,6 @@ Imports System.Threading.Thread
 Partial Public Class frmChronosense
     Inherits System.Windows.Forms.Form
 
-#Region " Code "
-
     ' Flag used to advice the group programming function upon the following state of the hand held dimmer
     Public Enum GangProgrammingStateEnum
         UnitProgrammed
@@ -466,8 +464,5 @@ Partial Public Class frmChronosense
         Next
         e.HasMorePages = False
     End Sub
-
-#End Region
-
 
 End Class

@@ -468,7 +468,6 @@ Partial Public Class frmChronosense
         Loop
     End Sub
 
-#Region " Programmer "
     Private Sub cmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowse.Click
         With ofdSelectFile
             .Multiselect = False
@@ -480,6 +479,5 @@ Partial Public Class frmChronosense
             Me.LampTypeError = False
         End If
     End Sub
-#End Region
 
 End Class

@@ -2,9 +2,6 @@ Partial Public Class frmChronosense
 
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-#End Region
-
     Dim ReadedDimRegime As String = ""
     Dim RetrievedUsbDimRegime As String = ""
     Dim Data(201, 45) As String
