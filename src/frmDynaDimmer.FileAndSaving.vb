@@ -259,18 +259,18 @@ Partial Public Class frmDynaDimmer
         ' from Data, whichever table gave the levels.
         Dim MakeBestand = Mid(txtDimregime.Text & "------------------", 1, 16) & "," & ConvertToHex2(d1) & "," & ConvertToHex3(t1) & "," & ConvertToHex2(d2) & "," & ConvertToHex3(t2) & "," & ConvertToHex2(d3) & "," & ConvertToHex3(t3) & "," & ConvertToHex2(d4) & "," & ConvertToHex3(t4) & "," & ConvertToHex2(d5) & "," & ConvertToHex2(Data(LampTypeIndex, 1)) & ConvertToHex2(OIndex) & "FFFF" & vbCr
         Dim Counter As Integer
-        Dim Monster As Char
-        Dim MonsterAscii As Integer
+        Dim SingleChar As Char
+        Dim ASCIIvalue As Integer
         ' Name is the form's own Name property here; it is reused to build the 16-character file
         ' name.
         Name = ""
         ' Only spaces, digits and ASCII letters are kept, so "A/B" becomes "A-B".
         For Counter = 1 To 16
-            Monster = Mid(MakeBestand, Counter, 1)
-            MonsterAscii = Asc(Monster)
-            Select Case MonsterAscii
+            SingleChar = Mid(MakeBestand, Counter, 1)
+            ASCIIvalue = Asc(SingleChar)
+            Select Case ASCIIvalue
                 Case 32, 48 To 57, 65 To 90, 97 To 122
-                    Name = Name & Monster
+                    Name = Name & SingleChar
                 Case Else
                     Name = Name & "-"
             End Select

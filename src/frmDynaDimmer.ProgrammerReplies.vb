@@ -20,9 +20,9 @@ Partial Public Class frmDynaDimmer
 
         Dim SStartHour As Integer
         Dim SLampType As Integer
-        Dim SCopy As Integer
+        Dim SMinutes As Integer
         Dim SLoop As Integer
-        Dim SValue1 As Integer
+        Dim STimeStep As Integer
 
 
         SLampType = HexToInt(Mid(ReceivedString, 49, 2))
@@ -66,32 +66,32 @@ Partial Public Class frmDynaDimmer
 
             ' tijd1 = ( < ) - 2048 ' time are needed in minutes : 1 minute = 1, 24 hours = 1440
 
-            SValue1 = (HexToInt(Mid(ReceivedString, 21, 3)) - 2048 + O + 540) \ 15
-            If SValue1 < trbTijd1.Minimum Or SValue1 > trbTijd1.Maximum Then
+            STimeStep = (HexToInt(Mid(ReceivedString, 21, 3)) - 2048 + O + 540) \ 15
+            If STimeStep < trbTijd1.Minimum Or STimeStep > trbTijd1.Maximum Then
                 trbTijd1.Value = 0
             Else
-                trbTijd1.Value = SValue1
+                trbTijd1.Value = STimeStep
             End If
 
-            SValue1 = (HexToInt(Mid(ReceivedString, 28, 3)) - 2048 + O + 540) \ 15
-            If SValue1 < trbTijd2.Minimum Or SValue1 > trbTijd2.Maximum Then
+            STimeStep = (HexToInt(Mid(ReceivedString, 28, 3)) - 2048 + O + 540) \ 15
+            If STimeStep < trbTijd2.Minimum Or STimeStep > trbTijd2.Maximum Then
                 trbTijd2.Value = 0
             Else
-                trbTijd2.Value = SValue1
+                trbTijd2.Value = STimeStep
             End If
 
-            SValue1 = (HexToInt(Mid(ReceivedString, 35, 3)) - 2048 + O + 540) \ 15
-            If SValue1 < trbTijd3.Minimum Or SValue1 > trbTijd3.Maximum Then
+            STimeStep = (HexToInt(Mid(ReceivedString, 35, 3)) - 2048 + O + 540) \ 15
+            If STimeStep < trbTijd3.Minimum Or STimeStep > trbTijd3.Maximum Then
                 trbTijd3.Value = 0
             Else
-                trbTijd3.Value = SValue1
+                trbTijd3.Value = STimeStep
             End If
 
-            SValue1 = (HexToInt(Mid(ReceivedString, 42, 3)) - 2048 + O + 540) \ 15
-            If SValue1 < trbTijd4.Minimum Or SValue1 > trbTijd4.Maximum Then
+            STimeStep = (HexToInt(Mid(ReceivedString, 42, 3)) - 2048 + O + 540) \ 15
+            If STimeStep < trbTijd4.Minimum Or STimeStep > trbTijd4.Maximum Then
                 trbTijd4.Value = 0
             Else
-                trbTijd4.Value = SValue1
+                trbTijd4.Value = STimeStep
             End If
 
             txtDimregime.Text = Mid(ReceivedString, 1, 16)
@@ -112,18 +112,18 @@ Partial Public Class frmDynaDimmer
             SStartHour = trbTijd1.Value \ 4 + 15
             If SStartHour >= 24 Then SStartHour = SStartHour - 24
 
-            SCopy = (trbTijd1.Value Mod 4) * 15
+            SMinutes = (trbTijd1.Value Mod 4) * 15
             ' Region 2 uses a 12-hour clock, and hours above 12 are shown minus 12 with PM.
             If My.Settings.SelectedRegion = 2 Then
                 If SStartHour = 0 Then
-                    txtStopTijd1.Text = "12:" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd1.Text = "12:" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 ElseIf SStartHour > 12 Then
-                    txtStopTijd1.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " PM"
+                    txtStopTijd1.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " PM"
                 Else
-                    txtStopTijd1.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd1.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 End If
             Else
-                txtStopTijd1.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2)
+                txtStopTijd1.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2)
             End If
 
             ' Each step's stop time is copied as the next step's start time, so the labels always
@@ -133,17 +133,17 @@ Partial Public Class frmDynaDimmer
             SStartHour = trbTijd2.Value \ 4 + 15
             If SStartHour >= 24 Then SStartHour = SStartHour - 24
 
-            SCopy = (trbTijd2.Value Mod 4) * 15
+            SMinutes = (trbTijd2.Value Mod 4) * 15
             If My.Settings.SelectedRegion = 2 Then
                 If SStartHour = 0 Then
-                    txtStopTijd2.Text = "12:" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd2.Text = "12:" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 ElseIf SStartHour > 12 Then
-                    txtStopTijd2.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " PM"
+                    txtStopTijd2.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " PM"
                 Else
-                    txtStopTijd2.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd2.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 End If
             Else
-                txtStopTijd2.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2)
+                txtStopTijd2.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2)
             End If
 
             txtStartTijd3.Text = txtStopTijd2.Text
@@ -151,17 +151,17 @@ Partial Public Class frmDynaDimmer
             SStartHour = trbTijd3.Value \ 4 + 15
             If SStartHour >= 24 Then SStartHour = SStartHour - 24
 
-            SCopy = (trbTijd3.Value Mod 4) * 15
+            SMinutes = (trbTijd3.Value Mod 4) * 15
             If My.Settings.SelectedRegion = 2 Then
                 If SStartHour = 0 Then
-                    txtStopTijd3.Text = "12:" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd3.Text = "12:" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 ElseIf SStartHour > 12 Then
-                    txtStopTijd3.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " PM"
+                    txtStopTijd3.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " PM"
                 Else
-                    txtStopTijd3.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd3.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 End If
             Else
-                txtStopTijd3.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2)
+                txtStopTijd3.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2)
             End If
 
             txtStartTijd4.Text = txtStopTijd3.Text
@@ -169,17 +169,17 @@ Partial Public Class frmDynaDimmer
             SStartHour = trbTijd4.Value \ 4 + 15
             If SStartHour >= 24 Then SStartHour = SStartHour - 24
 
-            SCopy = (trbTijd4.Value Mod 4) * 15
+            SMinutes = (trbTijd4.Value Mod 4) * 15
             If My.Settings.SelectedRegion = 2 Then
                 If SStartHour = 0 Then
-                    txtStopTijd4.Text = "12:" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd4.Text = "12:" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 ElseIf SStartHour > 12 Then
-                    txtStopTijd4.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " PM"
+                    txtStopTijd4.Text = (SStartHour - 12) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " PM"
                 Else
-                    txtStopTijd4.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2) & " AM"
+                    txtStopTijd4.Text = SStartHour & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2) & " AM"
                 End If
             Else
-                txtStopTijd4.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SCopy, 2)
+                txtStopTijd4.Text = Microsoft.VisualBasic.Right("0" & SStartHour, 2) & ":" & Microsoft.VisualBasic.Right("0" & SMinutes, 2)
             End If
 
             txtStartTijd5.Text = txtStopTijd4.Text

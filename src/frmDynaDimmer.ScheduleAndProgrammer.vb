@@ -404,7 +404,7 @@ Partial Public Class frmDynaDimmer
     Public Sub Programm(ByVal vLocatie As String)
 
         Dim f As Integer
-        Dim vKeer As Integer
+        Dim vAscii As Integer
         Dim vLampIndex As Integer
         Dim vNiveau1 As Integer
         Dim vNiveau2 As Integer
@@ -437,8 +437,7 @@ Partial Public Class frmDynaDimmer
             Exit Sub
         End If
 
-        Dim vFolder As IO.FileInfo
-        Dim vPath As String
+        Dim vFile As IO.FileInfo
         Dim vLine As String
 
         vLampIndex = GetLampTypeIndex()
@@ -486,34 +485,33 @@ Partial Public Class frmDynaDimmer
         ' reads row 0.
         log = log & ConvertToHex2(Data(vLampIndex, 1)) & ConvertToHex2(MidNightOffset(cmbMidnightOffset.SelectedIndex + 1, 1))
         log = log & "FFFF" & vbCr
-        Dim vString As Char
-        Dim vString2 As String = ""
+        Dim vChar As Char
+        Dim vPath As String = ""
 
         For f = 1 To 16
             ' The file name uses the same padded 16-character name. Anything other than a space, a
             ' digit or an ASCII letter becomes "-", so "A/B" and "A.B" both map to
             ' "A-B-------------.dta".
-            vString = Mid(txtDimregime.Text & "----------------", f, 1)
-            vKeer = Asc(vString)
+            vChar = Mid(txtDimregime.Text & "----------------", f, 1)
+            vAscii = Asc(vChar)
 
-            Select Case vKeer
+            Select Case vAscii
                 Case 32, 48 To 57, 65 To 90, 97 To 122
-                    vString2 = vString2 & vString
+                    vPath = vPath & vChar
                 Case Else
-                    vString2 = vString2 & "-"
+                    vPath = vPath & "-"
             End Select
 
         Next
-        vString2 = "C:\DynadimmerDimmingShapes\" & vString2 & ".dta"
+        vPath = "C:\DynadimmerDimmingShapes\" & vPath & ".dta"
 
-        vPath = vString2
-        vFolder = New IO.FileInfo(vPath)
+        vFile = New IO.FileInfo(vPath)
 
         Dim vObjReader As System.IO.StreamReader
         ' A read-only shape file locks the curve under this name. The command is sent only when
         ' the file's first line matches it exactly; otherwise nothing goes to the device. This
         ' branch never calls SaveAllDataToFile.
-        If vFolder.Exists = True And vFolder.IsReadOnly = True And DimmingCurveConvert = False Then
+        If vFile.Exists = True And vFile.IsReadOnly = True And DimmingCurveConvert = False Then
 
             vObjReader = New System.IO.StreamReader(vPath)
 

@@ -394,12 +394,12 @@ Partial Class frmDynaDimmer
         dimRegimeName = "C:\DynadimmerDimmingShapes\" & dimRegimeName & ".dta"
 
         ' When the name of the dimming shape is already on the PC check for changed values
-        Dim dimRegimeTempName As FileInfo = New FileInfo(dimRegimeName)
+        Dim dimRegimeFileInfo As FileInfo = New FileInfo(dimRegimeName)
 
         ' The And operator evaluates all three conditions. An existing read-only shape file may
         ' only be resent unchanged; any difference shows message 88 and nothing is written.
         ' DimmingCurveConvert skips this check so a converted shape can be saved.
-        If dimRegimeTempName.Exists And dimRegimeTempName.IsReadOnly And Not DimmingCurveConvert Then
+        If dimRegimeFileInfo.Exists And dimRegimeFileInfo.IsReadOnly And Not DimmingCurveConvert Then
             Dim dimRegimeFileExisting As New System.IO.StreamReader(dimRegimeName)
             Dim dimRegimeLine As String = dimRegimeFileExisting.ReadLine
             dimRegimeFileExisting.Close()
