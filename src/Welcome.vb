@@ -27,7 +27,7 @@ Public Class Welcome
         Dim InputString As String
         Dim i As Integer
         Dim Index As Integer
-        Dim MyText As StreamReader
+        Dim Reader As StreamReader
         Dim CheckSum As Double
         Dim TempString As String
 
@@ -41,10 +41,10 @@ Public Class Welcome
 
             ' The last line of the file holds the checksum, not a language. Each line before it
             ' adds its length plus each character code times its 1-based position.
-            MyText = New StreamReader("DynadimmerLanguageFile_EU.txt", System.Text.Encoding.Unicode)
+            Reader = New StreamReader("DynadimmerLanguageFile_EU.txt", System.Text.Encoding.Unicode)
             CheckSum = 0        'Reset checksum accumulate
             TempString = ""
-            InputString = MyText.ReadLine
+            InputString = Reader.ReadLine
             Index = 0
 
             Do Until InputString Is Nothing
@@ -68,7 +68,7 @@ Public Class Welcome
                 i = InStr(1, InputString, ",")
                 Language_Euro(Index) = Mid(InputString, 1, i - 1)
 
-                InputString = MyText.ReadLine
+                InputString = Reader.ReadLine
 
                 ' Any line shorter than 15 characters is taken as the checksum record and ends
                 ' reading, so data lines must be 15 characters or longer. The first line is never
@@ -81,7 +81,7 @@ Public Class Welcome
                 Index = Index + 1
             Loop
 
-            MyText.Close()
+            Reader.Close()
 
             ' If no short line comes before end of file, TempString is left empty and the file is
             ' rejected like a bad checksum.
@@ -104,10 +104,10 @@ Public Class Welcome
 
         ' Asia Pacific region
         If File.Exists("DynadimmerLanguageFile_AP.txt") Then
-            MyText = New StreamReader("DynadimmerLanguageFile_AP.txt", System.Text.Encoding.Unicode)
+            Reader = New StreamReader("DynadimmerLanguageFile_AP.txt", System.Text.Encoding.Unicode)
             CheckSum = 0        'Reset checksum accumulate
             TempString = ""
-            InputString = MyText.ReadLine
+            InputString = Reader.ReadLine
             Index = 0
             Do Until InputString Is Nothing
 
@@ -125,7 +125,7 @@ Public Class Welcome
                 i = InStr(1, InputString, ",")
                 Language_Asia(Index) = Mid(InputString, 1, i - 1)
 
-                InputString = MyText.ReadLine
+                InputString = Reader.ReadLine
 
                 If Len(InputString) < 15 Then      'Stop reading the rest because InputString is the present CRC
                     TempString = InputString
@@ -135,7 +135,7 @@ Public Class Welcome
                 Index = Index + 1
             Loop
 
-            MyText.Close()
+            Reader.Close()
 
             If Len(TempString) > 0 Then
                 If CDbl(Mid(TempString, 1, 14)) <> CheckSum Then
@@ -152,10 +152,10 @@ Public Class Welcome
 
         ' North America region
         If File.Exists("DynadimmerLanguageFile_NA.txt") Then
-            MyText = New StreamReader("DynadimmerLanguageFile_NA.txt", System.Text.Encoding.Unicode)
+            Reader = New StreamReader("DynadimmerLanguageFile_NA.txt", System.Text.Encoding.Unicode)
             CheckSum = 0        'Reset checksum accumulate
             TempString = ""
-            InputString = MyText.ReadLine
+            InputString = Reader.ReadLine
             Index = 0
             Do Until InputString Is Nothing
 
@@ -173,7 +173,7 @@ Public Class Welcome
                 i = InStr(1, InputString, ",")
                 Language_NA(Index) = Mid(InputString, 1, i - 1)
 
-                InputString = MyText.ReadLine
+                InputString = Reader.ReadLine
 
                 If Len(InputString) < 15 Then      'Stop reading the rest because InputString is the present CRC
                     TempString = InputString
@@ -183,7 +183,7 @@ Public Class Welcome
                 Index = Index + 1
             Loop
 
-            MyText.Close()
+            Reader.Close()
 
             If Len(TempString) > 0 Then
                 If CDbl(Mid(TempString, 1, 14)) <> CheckSum Then
